@@ -310,6 +310,12 @@ Public Class claProtocoleServeurVMC
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Export_Tableur : " & ex.Message
         End Try
+      Case "300" To "399"
+        Try
+          f_demande_Geolocalisation(p_Dialogue)
+        Catch ex As Exception
+          p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Geolocalisation : " & ex.Message
+        End Try
       Case Else
         ' Code requête inconnu
         szMessage = _oLocal.GetText(Asy.IdRes, _
@@ -855,6 +861,7 @@ Public Class claProtocoleServeurVMC
 
       ' Only processes in the same session as VMC count. The name test is a case-sensitive
       ' substring match on "gdc".
+      Try
       If Liste_Processus(iCpt).SessionId = Process.GetCurrentProcess.SessionId AndAlso _
          Liste_Processus(iCpt).ProcessName.Contains("gdc") Then
         ' Processus du user VMC de même session que VMC
@@ -862,6 +869,9 @@ Public Class claProtocoleServeurVMC
         bPresence = True
         Exit For
       End If
+      Catch ex As InvalidOperationException
+        ' A process that ended since the list was taken (Mono reads its name only now) is skipped.
+      End Try
     Next iCpt
 
     Return bPresence

@@ -70,7 +70,7 @@ Public Class claObservateur
         Dim LastCreationTime As DateTime = Now.AddDays(-1)
         RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Purge des répertoires", "I", False))
         Try
-            For Each L_Row As dsConfigObservateur.dtConfigObservateurRow In _oBag.UserGlobalSettings.dsConfigObservateur.dtConfigObservateur.Rows
+            For Each L_Row As dsConfigObservateur0.dtConfigObservateurRow In _oBag.UserGlobalSettings.dsConfigObservateur.dtConfigObservateur.Rows
                 If My.Computer.FileSystem.DirectoryExists(L_Row.directory) Then
                     Dim Files As String
                     For Each Files In My.Computer.FileSystem.GetFiles(L_Row.directory, FileIO.SearchOption.SearchTopLevelOnly, L_Row.file_mask)
@@ -119,7 +119,7 @@ Public Class claObservateur
         _Watchers = New List(Of FileSystemWatcher)
         Dim Watcher As claWatcher
         Dim Printer As claPrinters.Printer
-        For Each L_Row As dsConfigObservateur.dtConfigObservateurRow In _oBag.UserGlobalSettings.dsConfigObservateur.dtConfigObservateur.Rows
+        For Each L_Row As dsConfigObservateur0.dtConfigObservateurRow In _oBag.UserGlobalSettings.dsConfigObservateur.dtConfigObservateur.Rows
             ' A row whose folder is missing, or whose printer is unknown, is reported and skipped.
             ' The other rows are still watched.
             If Not My.Computer.FileSystem.DirectoryExists(L_Row.directory) Then

@@ -93,8 +93,8 @@ Public MustInherit Class claTableurExport
     ''' <remarks></remarks>
     Friend Function f_Convertir_DataType(ByVal p_CodeVMC As String) As String
 
-        ' An empty code and an unknown first letter both give "T". Only "D" gives "D", and every
-        ' other listed letter, including "S", gives "N".
+        ' An empty code, an unknown first letter, "S" (text) and "T" give "T". Only "D" gives "D",
+        ' and every other listed letter gives "N".
         Dim d_Resultat As String = "T" ' type par défaut
         Dim d_CodeTypeVMC As String = "S" ' type de donnée VMC
 
@@ -106,7 +106,7 @@ Public MustInherit Class claTableurExport
 
         Select Case d_CodeTypeVMC
             Case "S" ' Texte
-                d_Resultat = "N"
+                d_Resultat = "T"
             Case "N" 'Numérique
                 d_Resultat = "N"
             Case "M" 'Monétaire

@@ -242,15 +242,15 @@ Public Class claTableurExportExcel
         ' COM references are released sheet, then book, then application, after Excel has been
         ' quit or shown.
         If Not _oExcelSheet Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelSheet)
+            If System.Runtime.InteropServices.Marshal.IsComObject(_oExcelSheet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelSheet)
             _oExcelSheet = Nothing
         End If
         If Not _oExcelBook Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelBook)
+            If System.Runtime.InteropServices.Marshal.IsComObject(_oExcelBook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelBook)
             _oExcelBook = Nothing
         End If
         If Not _oExcelApp Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelApp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(_oExcelApp) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_oExcelApp)
             _oExcelApp = Nothing
         End If
         _flag_Demarrage_Provoque = False

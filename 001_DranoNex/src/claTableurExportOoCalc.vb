@@ -159,11 +159,12 @@ Public Class claTableurExportOoCalc
         ' manager.
         System.Windows.Forms.Application.DoEvents()
         System.Threading.Thread.Sleep(250)
-        If _ooColumns IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooColumns) : _ooColumns = Nothing
-        If _ooSheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooSheet) : _ooSheet = Nothing
-        If _ooBook IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooBook) : _ooBook = Nothing
-        If _ooDesktop IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooDesktop) : _ooDesktop = Nothing
-        If _ooServiceManager IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooServiceManager) : _ooServiceManager = Nothing
+        If _ooColumns IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(_ooColumns) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooColumns)
+        If _ooSheet IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(_ooSheet) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooSheet)
+        If _ooBook IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(_ooBook) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooBook)
+        If _ooDesktop IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(_ooDesktop) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooDesktop)
+        If _ooServiceManager IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(_ooServiceManager) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(_ooServiceManager)
+        _ooColumns = Nothing : _ooSheet = Nothing : _ooBook = Nothing : _ooDesktop = Nothing : _ooServiceManager = Nothing
         _flag_Demarrage_Provoque = False
         _flag_Ouvrir_OpenOffice = False
 

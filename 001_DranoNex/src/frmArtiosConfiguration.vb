@@ -35,6 +35,7 @@ Public Class frmArtiosConfiguration
     _DataConfigArtios = New claDataConfigArtios(_oBag.UserGlobalSettings.Artios_Config_Directory)
 
     lbl_Message.Text = ""
+    gri_ListeChamps.ContextMenuStrip = ts_popr_ListeChamps
 
     ' Stays Inactive until Formulaire_Configurer sets the real mode.
     _ModeSaisie = eModeSaisie.Inactive
@@ -940,7 +941,11 @@ Public Class frmArtiosConfiguration
 
     v_Form = New frmArtiosChamp(_oBag, _Num_Config)
     v_Form.Formulaire_Configurer(eModeSaisie.Creation, -1)
+    ' The grid is unbound while the field is added: Mono's DataGrid breaks when a first row comes
+    ' into the empty view it shows.
+    gri_ListeChamps.DataSource = Nothing
     v_Form.ShowDialog()
+    Artios_Champs_Parametrables_Charger()
 
   End Sub
 
@@ -1017,6 +1022,7 @@ Public Class frmArtiosConfiguration
     _oBag.dsConfigArtios.CONFIG_CHAMPS.FindByNUM_CONFIGNUM_ORDER(_Num_Config, CShort(v_Index_Row)).NUM_ORDER = -1
     _oBag.dsConfigArtios.CONFIG_CHAMPS.FindByNUM_CONFIGNUM_ORDER(_Num_Config, CShort(v_Index_Enr)).NUM_ORDER = CShort(v_Index_Row)
     _oBag.dsConfigArtios.CONFIG_CHAMPS.FindByNUM_CONFIGNUM_ORDER(_Num_Config, -1).NUM_ORDER = CShort(v_Index_Enr)
+    gri_ListeChamps.Refresh()
 
     ' Sauvegarde du fichier xml.
     _DataConfigArtios.Save_Fichier(_RowModif, _dv_ListeOverlays, _dv_ListeChamps)
@@ -1435,10 +1441,10 @@ Public Class frmArtiosConfiguration
     v_Client.VAS_Tester_Connexion(txt_Artios_Hostname.BoxText, txt_Num_Port_Serveur.BoxText, v_LibErr, v_VAS_LibErr)
 
     ' A local error message takes precedence over the one returned by the server, which is then
-    ' not shown.
+    ' not shown. VAS answers "0" when the test succeeds.
     If v_LibErr <> "" Then
       MsgBox(v_LibErr, MsgBoxStyle.OkOnly, Me.Text)
-    ElseIf v_VAS_LibErr <> "" Then
+    ElseIf v_VAS_LibErr <> "0" Then
       MsgBox(v_VAS_LibErr, MsgBoxStyle.OkOnly, Me.Text)
     Else
       MsgBox(_oLocal.GetText(Asy.IdRes, "_#0187", "Connexion réussie."), MsgBoxStyle.OkOnly, Me.Text)

@@ -247,6 +247,9 @@ Public Class frmMain
         '#### Fermer serveur VMC
         _oServeurVMC.Serveur_Fermer()
         _oServeurVMC = Nothing
+
+        '#### Retirer l'icône de la zone de notification (sous Mono, sinon son finaliseur bloque la sortie)
+        NotifyIcon.Dispose()
         '
     End Sub
 

@@ -44,6 +44,7 @@ Public Class frmTestProtocole
             ' Deferred processing is run only for the last line processed, and only when its code
             ' is "101".
             If DI.Traitement_Differe = "101" Then
+                DI = New DranoNex.claDialogue(DI.Traitement_Differe)
                 o.Executer_Traitement_Differe(DI)
                 If DI.Message_Console.Length > 0 Then
                     MsgBox(DI.Reponse_Serveur + vbCrLf + DI.Message_Console)

@@ -61,6 +61,7 @@ Public Enum eTextBoxDataType
     [Integer]
     [Decimal]
     MinTimeSpan
+    Int = [Integer]
 End Enum
 
 ''' <summary>
@@ -85,6 +86,7 @@ Public Enum eTextBoxZero
     ''' <summary>Le 0 s'affiche en gris.</summary>
     ZeroYesGray
     ZeroEmptyYes
+    Letter
 End Enum
 
 ''' <summary>

@@ -1,0 +1,131 @@
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports Volume_Artios_Server
+
+''' <summary>
+''' Artios requests (software 02, 010-040) as the program's server (claServeurVMC) runs them for a
+''' client, against the Volume Artios Server stand-in (stubs/VolumeArtiosServer, started as a
+''' process).
+''' </summary>
+Public Class ArtiosTests
+
+    Private Shared Function Port_Libre() As Integer
+        Dim lEcoute As New TcpListener(IPAddress.Loopback, 0)
+        lEcoute.Start()
+        Dim lPort As Integer = CType(lEcoute.LocalEndpoint, IPEndPoint).Port
+        lEcoute.Stop()
+        Return lPort
+    End Function
+
+    ''' <summary>
+    ''' A folder holding one environment file (number 1, Volume host "volsrv", Oracle base "orcl",
+    ''' company "AB", site "01", VAS on localhost:p_Port_VAS) and the study folders, with the layout
+    ''' BOITE01.MFG.
+    ''' </summary>
+    Private Shared Function Preparer_Environnement(ByVal p_Port_VAS As Integer) As String
+        Dim lRepertoire As String = Path.Combine(Path.GetTempPath(), "DranoNex.Tests.Artios." & p_Port_VAS)
+        If Directory.Exists(lRepertoire) Then Directory.Delete(lRepertoire, True)
+        Directory.CreateDirectory(Path.Combine(lRepertoire, "mfg"))
+        File.WriteAllText(Path.Combine(lRepertoire, "mfg", "BOITE01.MFG"), "")
+        Dim lDs As New dsConfigArtios0
+        Dim lRow As dsConfigArtios0.CONFIG_ARTIOSRow = lDs.CONFIG_ARTIOS.InitNewRow()
+        lRow.NOM_ENV = "Test"
+        lRow.ID_STRING_CONFIG = "#volsrv#O#orcl#AB #01#"
+        lRow.ARTIOS_HOSTNAME = "localhost"
+        lRow.ARTIOS_PORT = CStr(p_Port_VAS)
+        lRow.MFG_SEARCH = True
+        lRow.MFG_ROOT_DIRECTORY = Path.Combine(lRepertoire, "mfg")
+        lRow.XMLDATA_DIRECTORY = Path.Combine(lRepertoire, "xml")
+        lRow.IMAGE_DIRECTORY = Path.Combine(lRepertoire, "images")
+        lDs.CONFIG_ARTIOS.AddCONFIG_ARTIOSRow(lRow)
+        Call New claDataConfigArtios(lRepertoire).Save_Fichier(lRow, New DataView(lDs.CONFIG_OVERLAYS), New DataView(lDs.CONFIG_CHAMPS))
+        Return lRepertoire
+    End Function
+
+    ''' <summary>
+    ''' The server with Artios enabled or not and the environments of p_Repertoire loaded, as
+    ''' frmMain loads them at start.
+    ''' </summary>
+    Private Shared Function Ouvrir_Serveur(ByVal p_Repertoire As String, ByVal p_Artios_Actif As Boolean, ByRef p_Port As Integer) As DranoNex.claServeurVMC
+        Dim lBag As New DranoNex.claBag
+        p_Port = Port_Libre()
+        lBag.UserGlobalSettings.Vmc_Listening_port = p_Port
+        lBag.UserGlobalSettings.Artios_Enable = p_Artios_Actif
+        lBag.UserGlobalSettings.Artios_Config_Directory = p_Repertoire
+        Call New claDataConfigArtios(p_Repertoire).Load(lBag.dsConfigArtios)
+        Dim lServeur As New DranoNex.claServeurVMC(lBag)
+        lServeur.Serveur_Ouvrir()
+        For i As Integer = 1 To 50
+            If lServeur.Serveur_Ouvert Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return lServeur
+    End Function
+
+    ''' <summary>
+    ''' Sends each request line on one connection and returns the reply lines.
+    ''' </summary>
+    Private Shared Function Envoyer(ByVal p_Repertoire As String, ByVal p_Artios_Actif As Boolean, ByVal ParamArray p_Demandes As String()) As List(Of String)
+        Dim lPort As Integer
+        Dim lServeur As DranoNex.claServeurVMC = Ouvrir_Serveur(p_Repertoire, p_Artios_Actif, lPort)
+        Dim lReponses As New List(Of String)
+        Try
+            Using lClient As New TcpClient()
+                lClient.Connect(IPAddress.Loopback, lPort)
+                lClient.ReceiveTimeout = 60000
+                Dim lLecteur As New StreamReader(lClient.GetStream(), Encoding.GetEncoding("windows-1252"))
+                For Each lDemande As String In p_Demandes
+                    Dim lOctets As Byte() = Encoding.GetEncoding("windows-1252").GetBytes(lDemande & vbCrLf)
+                    lClient.GetStream().Write(lOctets, 0, lOctets.Length)
+                    lReponses.Add(lLecteur.ReadLine())
+                Next
+            End Using
+        Finally
+            lServeur.Serveur_Fermer()
+        End Try
+        Return lReponses
+    End Function
+
+    <Fact>
+    Public Sub Init_Environnement_Connu_Et_Inconnu()
+        Dim lReponses As List(Of String) = Envoyer(Preparer_Environnement(Port_Libre()), True,
+                                                   "0302001006volsrvO04orclAB 201", "0302001006volsrvO04orclXY 201")
+        Assert.Equal("0OK_003001#", lReponses(0))
+        Assert.StartsWith("ERROR_2001 ", lReponses(1))
+    End Sub
+
+    <Fact>
+    Public Sub Generation_Chargement_Par_VAS_Puis_Variables()
+        Dim lPort_VAS As Integer = Port_Libre()
+        Dim lRepertoire As String = Preparer_Environnement(lPort_VAS)
+        Dim lVAS As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "VolumeArtiosServer.exe") & """ " & lPort_VAS & " """ & lRepertoire & """") With {.UseShellExecute = False})
+        Try
+            For i As Integer = 1 To 100
+                Try
+                    Using lEssai As New TcpClient("localhost", lPort_VAS)
+                    End Using
+                    Exit For
+                Catch ex As SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+            Dim lReponses As List(Of String) = Envoyer(lRepertoire, True, "03020020001BOITE01", "03020040design_file_name", "03020040absente")
+            Assert.Equal("0OK_000#", lReponses(0))
+            Assert.True(File.Exists(Path.Combine(lRepertoire, "xml", "BOITE01.MFG.xml")))
+            Assert.Equal("0OK_011BOITE01.MFG#", lReponses(1))
+            Assert.StartsWith("WARNING_2004 ", lReponses(2))
+        Finally
+            lVAS.Kill()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Generation_En_Erreur_VAS_Injoignable_Et_Artios_Inactif()
+        Dim lRepertoire As String = Preparer_Environnement(Port_Libre())
+        Assert.StartsWith("ERROR_2008 ", Envoyer(lRepertoire, True, "03020020001BOITE01")(0))
+        Assert.StartsWith("ERROR_2006 ", Envoyer(lRepertoire, False, "03020020001BOITE01")(0))
+    End Sub
+
+End Class
