@@ -78,7 +78,7 @@ Public Class claProtocoleServeurVMC
                                   "_#0316", _
                                   "Erreur protocole : Chaîne incomplète (%1)", _
                                   New String() {p_Dialogue.Demande_Client})
-      p_Dialogue.Reponse_Serveur = "ERROR_616 (" & szMessage & ")"
+      p_Dialogue.Reponse_Serveur = "ERROR_616 (" & szMessage & ")#"
       p_Dialogue.Message_Console = "[616] " & szMessage
       Exit Sub
     End If
@@ -96,7 +96,7 @@ Public Class claProtocoleServeurVMC
                                     "_#0317", _
                                     "Erreur protocole : Code Protocole inconnu (%1)", _
                                     New String() {p_Dialogue.Code_Protocole})
-        p_Dialogue.Reponse_Serveur = "ERROR_601 (" & szMessage & ")"
+        p_Dialogue.Reponse_Serveur = "ERROR_601 (" & szMessage & ")#"
         p_Dialogue.Message_Console = "[601] " & szMessage
     End Select
 
@@ -129,8 +129,8 @@ Public Class claProtocoleServeurVMC
       ' The four characters after the flag are taken before decryption replaces Demande_Client.
       ' They are echoed after "1" so the reply carries the same code the client sent.
       szCodeDemande = p_Dialogue.Demande_Client.Substring(0, 4)
-      ' On failure, f_Decryptage_Demande has already set ERROR_617, and the sub exits before the
-      ' "#" delimiter is appended.
+      ' On failure, f_Decryptage_Demande has already set ERROR_617 with its "#" delimiter, and the
+      ' sub exits.
       If Not f_Decryptage_Demande(p_Dialogue) Then
         Exit Sub
       End If
@@ -387,7 +387,7 @@ Public Class claProtocoleServeurVMC
                                   "_#0320", _
                                   "Erreur protocole : Demande incorrecte (%1)", _
                                   New String() {p_Dialogue.Demande_Client})
-      p_Dialogue.Reponse_Serveur = "ERROR_617 (" & szMessage & ")"
+      p_Dialogue.Reponse_Serveur = "ERROR_617 (" & szMessage & ")#"
       p_Dialogue.Message_Console = "[617] " & szMessage
       Return False
     End If

@@ -4,9 +4,6 @@
 Public Class VSCheckBox
     Inherits CheckBox
 
-    Private _LabelUnderLine As Boolean
-    Private _RbtnButtonEnabled As Boolean
-
     Public Property LabelText() As String
         Get
             Return Text
@@ -18,22 +15,14 @@ Public Class VSCheckBox
 
     Public Property LabelUnderLine() As Boolean
         Get
-            Return _LabelUnderLine
+            Return Font.Underline
         End Get
         Set(ByVal value As Boolean)
-            _LabelUnderLine = value
             If Font.Underline <> value Then Font = New Font(Font, Font.Style Xor FontStyle.Underline)
         End Set
     End Property
 
     ''' <summary>Etat du bouton de droite ; la case n'en affiche pas, la valeur est seulement gardée.</summary>
-    Public Property RbtnButtonEnabled() As Boolean
-        Get
-            Return _RbtnButtonEnabled
-        End Get
-        Set(ByVal value As Boolean)
-            _RbtnButtonEnabled = value
-        End Set
-    End Property
+    Public Property RbtnButtonEnabled As Boolean
 
 End Class

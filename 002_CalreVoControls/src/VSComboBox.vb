@@ -12,8 +12,6 @@ Public Class VSComboBox
     Private WithEvents btn_Droite As New Button
     Private _BoxWidth As Integer = 100
     Private _RbtnButtonVisible As Boolean
-    Private _Item0ForeColor As Color = SystemColors.WindowText
-    Private _ImageList As ImageList
 
     Public Event SelectedIndexChanged As EventHandler
     Public Event RightButtonClick As EventHandler
@@ -116,26 +114,10 @@ Public Class VSComboBox
         End Set
     End Property
 
-    Public Property Item0ForeColor() As Color
-        Get
-            Return _Item0ForeColor
-        End Get
-        Set(ByVal value As Color)
-            _Item0ForeColor = value
-            ComboBox1.Invalidate()
-        End Set
-    End Property
+    Public Property Item0ForeColor As Color = SystemColors.WindowText
 
     ''' <summary>Images des éléments : l'image N s'affiche devant l'élément N.</summary>
-    Public Property ImageList() As ImageList
-        Get
-            Return _ImageList
-        End Get
-        Set(ByVal value As ImageList)
-            _ImageList = value
-            ComboBox1.Invalidate()
-        End Set
-    End Property
+    Public Property ImageList As ImageList
 
     Public Property RbtnButtonVisible() As Boolean
         Get
@@ -175,11 +157,11 @@ Public Class VSComboBox
         e.DrawBackground()
         If e.Index < 0 Then Return
         Dim w_X As Integer = e.Bounds.X
-        If _ImageList IsNot Nothing AndAlso e.Index < _ImageList.Images.Count Then
-            _ImageList.Draw(e.Graphics, w_X, e.Bounds.Y, e.Index)
-            w_X += _ImageList.ImageSize.Width
+        If ImageList IsNot Nothing AndAlso e.Index < ImageList.Images.Count Then
+            ImageList.Draw(e.Graphics, w_X, e.Bounds.Y, e.Index)
+            w_X += ImageList.ImageSize.Width
         End If
-        Dim w_Couleur As Color = If(e.Index = 0 AndAlso (e.State And DrawItemState.Selected) = 0, _Item0ForeColor, e.ForeColor)
+        Dim w_Couleur As Color = If(e.Index = 0 AndAlso (e.State And DrawItemState.Selected) = 0, Item0ForeColor, e.ForeColor)
         TextRenderer.DrawText(e.Graphics, ComboBox1.GetItemText(ComboBox1.Items(e.Index)), e.Font, New Point(w_X, e.Bounds.Y), w_Couleur)
         e.DrawFocusRectangle()
     End Sub

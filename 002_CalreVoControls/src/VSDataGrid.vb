@@ -7,7 +7,6 @@ Public Class VSDataGrid
     Inherits DataGrid
 
 #Region "Declarations"
-    Private _RowSelectionEnabled As Boolean
     Private _DernierClic As DataGrid.HitTestInfo = DataGrid.HitTestInfo.Nowhere
 
     ''' <summary>Double-clic sur une cellule : sa ligne et sa colonne.</summary>
@@ -16,14 +15,7 @@ Public Class VSDataGrid
 
 #Region "Proprietes"
     ''' <summary>Un clic sur une cellule sélectionne toute sa ligne.</summary>
-    Public Property RowSelectionEnabled() As Boolean
-        Get
-            Return _RowSelectionEnabled
-        End Get
-        Set(ByVal value As Boolean)
-            _RowSelectionEnabled = value
-        End Set
-    End Property
+    Public Property RowSelectionEnabled As Boolean
 
     ''' <summary>Textes de l'export de la grille vers un tableur.</summary>
     Public Property ExportBusyMessage As String
@@ -76,7 +68,7 @@ Public Class VSDataGrid
 
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
         MyBase.OnMouseUp(e)
-        If _RowSelectionEnabled AndAlso _DernierClic.Type = DataGrid.HitTestType.Cell Then [Select](_DernierClic.Row)
+        If RowSelectionEnabled AndAlso _DernierClic.Type = DataGrid.HitTestType.Cell Then [Select](_DernierClic.Row)
     End Sub
 
     Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
@@ -97,9 +89,6 @@ Public Class VSDataGridTextBoxColumn
 
 #Region "Declarations"
     Private ReadOnly _Colonne As Integer
-    Private _ColumnType As eTextBoxColumnType = eTextBoxColumnType.String
-    Private _ZeroValue As eTextBoxZero = eTextBoxZero.ZeroYes
-    Private _Autosize As Boolean
 
     Public Event CellFormat As VSFormatCellEventHandler
 #End Region
@@ -110,34 +99,13 @@ Public Class VSDataGridTextBoxColumn
     End Sub
 
 #Region "Proprietes"
-    Public Property ColumnType() As eTextBoxColumnType
-        Get
-            Return _ColumnType
-        End Get
-        Set(ByVal value As eTextBoxColumnType)
-            _ColumnType = value
-        End Set
-    End Property
+    Public Property ColumnType As eTextBoxColumnType = eTextBoxColumnType.String
 
     ''' <summary>Affichage du zéro : avec Letter, une cellule dont le texte est « 0 » reste vide.</summary>
-    Public Property ZeroValue() As eTextBoxZero
-        Get
-            Return _ZeroValue
-        End Get
-        Set(ByVal value As eTextBoxZero)
-            _ZeroValue = value
-        End Set
-    End Property
+    Public Property ZeroValue As eTextBoxZero = eTextBoxZero.ZeroYes
 
     ''' <summary>La colonne prend la largeur libre de la grille (VSDataGrid.CalcAutosize).</summary>
-    Public Property Autosize() As Boolean
-        Get
-            Return _Autosize
-        End Get
-        Set(ByVal value As Boolean)
-            _Autosize = value
-        End Set
-    End Property
+    Public Property Autosize As Boolean
 #End Region
 
 #Region "Methodes"
@@ -145,13 +113,13 @@ Public Class VSDataGridTextBoxColumn
         Dim e As New VSFormatCellEventArgs(rowNum, _Colonne, backBrush, foreBrush)
         RaiseEvent CellFormat(Me, e)
         Dim v_Valeur As Object = GetColumnValueAtRow(source, rowNum)
-        If _ColumnType = eTextBoxColumnType.Boolean Then
+        If ColumnType = eTextBoxColumnType.Boolean Then
             g.FillRectangle(e.BackBrush, bounds)
             Dim w_Case As New Rectangle(bounds.X + (bounds.Width - 13) \ 2, bounds.Y + (bounds.Height - 13) \ 2, 13, 13)
             ControlPaint.DrawCheckBox(g, w_Case, If(TypeOf v_Valeur Is Boolean AndAlso CBool(v_Valeur), ButtonState.Checked, ButtonState.Normal) Or ButtonState.Flat)
         Else
             Dim w_Texte As String = If(v_Valeur Is Nothing OrElse IsDBNull(v_Valeur), NullText, v_Valeur.ToString())
-            If _ZeroValue = eTextBoxZero.Letter AndAlso w_Texte = "0" Then w_Texte = ""
+            If ZeroValue = eTextBoxZero.Letter AndAlso w_Texte = "0" Then w_Texte = ""
             PaintText(g, bounds, w_Texte, e.BackBrush, e.ForeBrush, alignToRight)
         End If
         If e.BackBrush IsNot backBrush Then e.BackBrush.Dispose()

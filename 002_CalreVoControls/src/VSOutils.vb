@@ -1,5 +1,5 @@
 ''' <summary>
-''' Mise en page commune des zones avec libellé (VSTextBox, VSComboBox).
+''' Mise en page et boutons de droite communs aux zones avec libellé (VSTextBox, VSComboBox).
 ''' </summary>
 Friend Module VSOutils
 

@@ -18,12 +18,6 @@ Public Class VSTextBox
     Private _BoxWidth As Integer = 100
     Private _RbtnVisible As Boolean
     Private _Rbtn2Visible As Boolean
-    Private _BoxDataType As eTextBoxDataType = eTextBoxDataType.String
-    Private _MinValue As Decimal = Decimal.MinValue
-    Private _MaxValue As Decimal = Decimal.MaxValue
-    Private _DecimalDigits As Integer
-    Private _LbtnEnabled As Boolean = True
-    Private _Autoscaling As Boolean
 
     Public Event RightButtonClick As EventHandler
     Public Event RightButton2Click As EventHandler
@@ -133,14 +127,7 @@ Public Class VSTextBox
     End Property
 
     ''' <summary>BoxWidth suit la mise à l'échelle du formulaire (police, résolution).</summary>
-    Public Property Autoscaling() As Boolean
-        Get
-            Return _Autoscaling
-        End Get
-        Set(ByVal value As Boolean)
-            _Autoscaling = value
-        End Set
-    End Property
+    Public Property Autoscaling As Boolean
 
     Public Property RbtnVisible() As Boolean
         Get
@@ -183,51 +170,16 @@ Public Class VSTextBox
     End Property
 
     ''' <summary>Type de donnée saisie : les types numériques sont vérifiés (MinValue, MaxValue, DecimalDigits).</summary>
-    Public Property BoxDataType() As eTextBoxDataType
-        Get
-            Return _BoxDataType
-        End Get
-        Set(ByVal value As eTextBoxDataType)
-            _BoxDataType = value
-        End Set
-    End Property
+    Public Property BoxDataType As eTextBoxDataType = eTextBoxDataType.String
 
-    Public Property MinValue() As Decimal
-        Get
-            Return _MinValue
-        End Get
-        Set(ByVal value As Decimal)
-            _MinValue = value
-        End Set
-    End Property
+    Public Property MinValue As Decimal = Decimal.MinValue
 
-    Public Property MaxValue() As Decimal
-        Get
-            Return _MaxValue
-        End Get
-        Set(ByVal value As Decimal)
-            _MaxValue = value
-        End Set
-    End Property
+    Public Property MaxValue As Decimal = Decimal.MaxValue
 
-    Public Property DecimalDigits() As Integer
-        Get
-            Return _DecimalDigits
-        End Get
-        Set(ByVal value As Integer)
-            _DecimalDigits = value
-        End Set
-    End Property
+    Public Property DecimalDigits As Integer
 
     ''' <summary>Etat du bouton d'action de gauche (une saisie valide l'active, voir VSEmailTextBox).</summary>
-    Public Property LbtnEnabled() As Boolean
-        Get
-            Return _LbtnEnabled
-        End Get
-        Set(ByVal value As Boolean)
-            _LbtnEnabled = value
-        End Set
-    End Property
+    Public Property LbtnEnabled As Boolean = True
 #End Region
 
 #Region "Methodes"
@@ -242,21 +194,21 @@ Public Class VSTextBox
     ''' </summary>
     Protected Overridable Function f_Valider_Saisie(ByVal p_Text As String, ByRef p_Value As Object) As Boolean
         Dim v_Valeur As Decimal
-        If _BoxDataType = eTextBoxDataType.String OrElse _BoxDataType = eTextBoxDataType.MinTimeSpan OrElse p_Text.Trim().Length = 0 Then
+        If BoxDataType = eTextBoxDataType.String OrElse BoxDataType = eTextBoxDataType.MinTimeSpan OrElse p_Text.Trim().Length = 0 Then
             p_Value = p_Text
             Return True
         End If
         If Not Decimal.TryParse(p_Text.Trim(), NumberStyles.Number, CultureInfo.CurrentCulture, v_Valeur) _
-           OrElse v_Valeur < _MinValue OrElse v_Valeur > _MaxValue _
-           OrElse (_BoxDataType <> eTextBoxDataType.Decimal AndAlso v_Valeur <> Decimal.Truncate(v_Valeur)) Then
+           OrElse v_Valeur < MinValue OrElse v_Valeur > MaxValue _
+           OrElse (BoxDataType <> eTextBoxDataType.Decimal AndAlso v_Valeur <> Decimal.Truncate(v_Valeur)) Then
             TextBox1.Select(0, TextBox1.Text.Length)
             BoxBackColor = Color.LightSalmon
             Return False
         End If
         BoxBackColor = SystemColors.Window
-        If _BoxDataType = eTextBoxDataType.Decimal Then
-            v_Valeur = Math.Round(v_Valeur, _DecimalDigits, MidpointRounding.AwayFromZero)
-            BoxText = v_Valeur.ToString("F" & _DecimalDigits, CultureInfo.CurrentCulture)
+        If BoxDataType = eTextBoxDataType.Decimal Then
+            v_Valeur = Math.Round(v_Valeur, DecimalDigits, MidpointRounding.AwayFromZero)
+            BoxText = v_Valeur.ToString("F" & DecimalDigits, CultureInfo.CurrentCulture)
         Else
             BoxText = v_Valeur.ToString("0", CultureInfo.CurrentCulture)
         End If
@@ -270,7 +222,7 @@ Public Class VSTextBox
     End Sub
 
     Protected Overrides Sub ScaleControl(ByVal factor As SizeF, ByVal specified As BoundsSpecified)
-        If _Autoscaling AndAlso (specified And BoundsSpecified.Width) <> 0 Then _BoxWidth = CInt(_BoxWidth * factor.Width)
+        If Autoscaling AndAlso (specified And BoundsSpecified.Width) <> 0 Then _BoxWidth = CInt(_BoxWidth * factor.Width)
         MyBase.ScaleControl(factor, specified)
     End Sub
 

@@ -52,7 +52,8 @@ Namespace Classes
             Coordonnees_a_rechercher.id_statut_geocod = 0
             Coordonnees_a_rechercher.latitude = 0
             Coordonnees_a_rechercher.longitude = 0
-            Dim sFichier As String = Path.Combine(Path.GetDirectoryName(GetType(claCalculCoordonnees).Assembly.Location), "CalreVo.Map.lieux.csv")
+            ' CodeBase: the folder the assembly was loaded from, also when a test runner shadow-copies it
+            Dim sFichier As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(claCalculCoordonnees).Assembly.CodeBase).LocalPath), "CalreVo.Map.lieux.csv")
             For Each sLigne As String In File.ReadAllLines(sFichier, Encoding.UTF8)
                 Dim t() As String = sLigne.Split(";"c)
                 If sLigne.StartsWith("#") OrElse t.Length < 6 Then Continue For

@@ -4,7 +4,6 @@ Imports CalreVo.Controls
 ''' Règles propres des contrôles de CalreVo.Controls : une zone vérifie sa saisie quand
 ''' l'utilisateur la quitte, et une saisie refusée y garde le focus.
 ''' </summary>
-<Collection("CalreVo.Controls")>
 Public Class ControlsTests
 
     ''' <summary>
@@ -50,8 +49,4 @@ Public Class ControlsTests
         End Using
     End Sub
 
-End Class
-
-<CollectionDefinition("CalreVo.Controls", DisableParallelization:=True)>
-Public Class ControlsCollection
 End Class

@@ -4,9 +4,6 @@ Imports System.Net.Sockets
 Imports System.Text
 Imports CalreVo.Kernel
 
-' Each claBag loads and may write the same settings files: the test classes run one after another.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The program's TCP server (claServeurVMC, opened as frmMain opens it) answering a client program
 ''' over a loopback connection.
