@@ -208,7 +208,7 @@ Public Class claWinMain
                 ' Paths come from HKEY_CURRENT_USER with an empty default. An empty path makes
                 ' f_Synchroniser return without copying anything.
                 l_RepertoireProgrammeSource = oReg.ReadValue(Registry.CurrentUser, REG_SectionConfig, REG_Emplacement, "")
-                f_Synchroniser(l_RepertoireProgrammeSource, _oUserSettings.VoluEdit_Update_Directory, "*.exe")
+                f_Synchroniser(_oUserSettings.VoluEdit_Update_Directory, l_RepertoireProgrammeSource, "*.exe")
             End If
 
             If _oUserSettings.VoluEdit_Documents_Update Then
@@ -219,17 +219,17 @@ Public Class claWinMain
                 If Not _Argument_Background Then
                     _frmProgression.Afficher_Etat(_oLocal.GetText(Asy.IdRes, "_#0329", "Synchronisation des documents VoluEdit"))
                 End If
-                f_Synchroniser(l_RepertoireDocumentsSource, _oUserSettings.VoluEdit_DVE_Update_Directory, "*.dve")
+                f_Synchroniser(_oUserSettings.VoluEdit_DVE_Update_Directory, l_RepertoireDocumentsSource, "*.dve")
 
                 If Not _Argument_Background Then
                     _frmProgression.Afficher_Etat(_oLocal.GetText(Asy.IdRes, "_#0330", "Synchronisation des catalogues VoluEdit"))
                 End If
-                f_Synchroniser(l_RepertoireCatalogues, _oUserSettings.VoluEdit_CVE_Update_Directory, "*.cve")
+                f_Synchroniser(_oUserSettings.VoluEdit_CVE_Update_Directory, l_RepertoireCatalogues, "*.cve")
 
                 If Not _Argument_Background Then
                     _frmProgression.Afficher_Etat(_oLocal.GetText(Asy.IdRes, "_#0331", "Synchronisation des éditions VoluEdit"))
                 End If
-                f_Synchroniser(l_RepertoireEditionSource, _oUserSettings.VoluEdit_EVE_Update_Directory, "*.eve")
+                f_Synchroniser(_oUserSettings.VoluEdit_EVE_Update_Directory, l_RepertoireEditionSource, "*.eve")
 
             End If
 

@@ -34,7 +34,7 @@ Public Class SyncTests
 
         Dim lCle As RegistryKey = Registry.CurrentUser.CreateSubKey(REG_SectionConfig)
         Dim lAncienEmplacement As Object = lCle.GetValue("Emplacement")
-        lCle.SetValue("Emplacement", lSourceVoluEdit)
+        lCle.SetValue("Emplacement", lCibleVoluEdit)
         Try
             Dim lBag As New DranoNex.claBag
             With lBag.UserGlobalSettings
@@ -42,7 +42,7 @@ Public Class SyncTests
                 .Genero_Source_Directory = lSource
                 .Genero_Destination_Directory = lCible
                 .VoluEdit_Update = True
-                .VoluEdit_Update_Directory = lCibleVoluEdit
+                .VoluEdit_Update_Directory = lSourceVoluEdit
                 .VoluEdit_Documents_Update = False
             End With
             Dim lWinMain As New DranoNex.claWinMain
