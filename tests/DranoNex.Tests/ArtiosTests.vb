@@ -1,7 +1,5 @@
 Imports System.IO
-Imports System.Net
 Imports System.Net.Sockets
-Imports System.Text
 Imports Volume_Artios_Server
 
 ''' <summary>
@@ -10,14 +8,6 @@ Imports Volume_Artios_Server
 ''' process).
 ''' </summary>
 Public Class ArtiosTests
-
-    Private Shared Function Port_Libre() As Integer
-        Dim lEcoute As New TcpListener(IPAddress.Loopback, 0)
-        lEcoute.Start()
-        Dim lPort As Integer = CType(lEcoute.LocalEndpoint, IPEndPoint).Port
-        lEcoute.Stop()
-        Return lPort
-    End Function
 
     ''' <summary>
     ''' A folder holding one environment file (number 1, Volume host "volsrv", Oracle base "orcl",
@@ -45,54 +35,22 @@ Public Class ArtiosTests
     End Function
 
     ''' <summary>
-    ''' The server with Artios enabled or not and the environments of p_Repertoire loaded, as
-    ''' frmMain loads them at start.
+    ''' Sends each request line to the server, with Artios enabled or not and the environments of
+    ''' p_Repertoire loaded as frmMain loads them at start, and returns the replies.
     ''' </summary>
-    Private Shared Function Ouvrir_Serveur(ByVal p_Repertoire As String, ByVal p_Artios_Actif As Boolean, ByRef p_Port As Integer) As DranoNex.claServeurVMC
+    Private Shared Function Envoyer(ByVal p_Repertoire As String, ByVal p_Artios_Actif As Boolean, ByVal ParamArray p_Demandes As String()) As List(Of String)
         Dim lBag As New DranoNex.claBag
-        p_Port = Port_Libre()
-        lBag.UserGlobalSettings.Vmc_Listening_port = p_Port
         lBag.UserGlobalSettings.Artios_Enable = p_Artios_Actif
         lBag.UserGlobalSettings.Artios_Config_Directory = p_Repertoire
         Call New claDataConfigArtios(p_Repertoire).Load(lBag.dsConfigArtios)
-        Dim lServeur As New DranoNex.claServeurVMC(lBag)
-        lServeur.Serveur_Ouvrir()
-        For i As Integer = 1 To 50
-            If lServeur.Serveur_Ouvert Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Return lServeur
-    End Function
-
-    ''' <summary>
-    ''' Sends each request line on one connection and returns the reply lines.
-    ''' </summary>
-    Private Shared Function Envoyer(ByVal p_Repertoire As String, ByVal p_Artios_Actif As Boolean, ByVal ParamArray p_Demandes As String()) As List(Of String)
-        Dim lPort As Integer
-        Dim lServeur As DranoNex.claServeurVMC = Ouvrir_Serveur(p_Repertoire, p_Artios_Actif, lPort)
-        Dim lReponses As New List(Of String)
-        Try
-            Using lClient As New TcpClient()
-                lClient.Connect(IPAddress.Loopback, lPort)
-                lClient.ReceiveTimeout = 60000
-                Dim lLecteur As New StreamReader(lClient.GetStream(), Encoding.GetEncoding("windows-1252"))
-                For Each lDemande As String In p_Demandes
-                    Dim lOctets As Byte() = Encoding.GetEncoding("windows-1252").GetBytes(lDemande & vbCrLf)
-                    lClient.GetStream().Write(lOctets, 0, lOctets.Length)
-                    lReponses.Add(lLecteur.ReadLine())
-                Next
-            End Using
-        Finally
-            lServeur.Serveur_Fermer()
-        End Try
-        Return lReponses
+        Return Interroger(lBag, p_Demandes)
     End Function
 
     <Fact>
     Public Sub Init_Environnement_Connu_Et_Inconnu()
         Dim lReponses As List(Of String) = Envoyer(Preparer_Environnement(Port_Libre()), True,
                                                    "0302001006volsrvO04orclAB 201", "0302001006volsrvO04orclXY 201")
-        Assert.Equal("0OK_003001#", lReponses(0))
+        Assert.Equal("0OK_003001#" & vbCrLf, lReponses(0))
         Assert.StartsWith("ERROR_2001 ", lReponses(1))
     End Sub
 
@@ -112,9 +70,9 @@ Public Class ArtiosTests
                 End Try
             Next
             Dim lReponses As List(Of String) = Envoyer(lRepertoire, True, "03020020001BOITE01", "03020040design_file_name", "03020040absente")
-            Assert.Equal("0OK_000#", lReponses(0))
+            Assert.Equal("0OK_000#" & vbCrLf, lReponses(0))
             Assert.True(File.Exists(Path.Combine(lRepertoire, "xml", "BOITE01.MFG.xml")))
-            Assert.Equal("0OK_011BOITE01.MFG#", lReponses(1))
+            Assert.Equal("0OK_011BOITE01.MFG#" & vbCrLf, lReponses(1))
             Assert.StartsWith("WARNING_2004 ", lReponses(2))
         Finally
             lVAS.Kill()

@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
 Imports ClosedXML.Excel
 
 ''' <summary>
@@ -12,69 +9,18 @@ Imports ClosedXML.Excel
 Public Class RelaisTests
 
     ''' <summary>
-    ''' A free base port whose next port (the one of the remote session RDP-Tcp#1) is free too.
-    ''' </summary>
-    Private Shared Function Port_Libre() As Integer
-        Do
-            Dim lEcoute As New TcpListener(IPAddress.Loopback, 0)
-            lEcoute.Start()
-            Dim lPort As Integer = CType(lEcoute.LocalEndpoint, IPEndPoint).Port
-            Dim lSuivant As New TcpListener(IPAddress.Any, lPort + 1)
-            Try
-                lSuivant.Start()
-                lSuivant.Stop()
-                Return lPort
-            Catch ex As SocketException
-            Finally
-                lEcoute.Stop()
-            End Try
-        Loop
-    End Function
-
-    ''' <summary>
     ''' Opens the workstation's server on the base port p_Port or, with p_Relais, the server of the
     ''' remote session RDP-Tcp#1 (on p_Port + 1) relaying to the workstation CLIENTNAME=localhost.
     ''' </summary>
-    Private Shared Function Ouvrir_Serveur(ByVal p_Port As Integer, ByVal p_Relais As Boolean, Optional ByVal p_Repertoire As String = "") As DranoNex.claServeurVMC
+    Private Shared Function Ouvrir_Poste_Ou_Session(ByVal p_Port As Integer, ByVal p_Relais As Boolean, Optional ByVal p_Repertoire As String = "") As DranoNex.claServeurVMC
         Dim lBag As New DranoNex.claBag
-        lBag.UserGlobalSettings.Vmc_Listening_port = p_Port
         lBag.UserGlobalSettings.Tableur_Relais = p_Relais
         lBag.UserGlobalSettings.Tableur_Output_Directory = p_Repertoire
         Environment.SetEnvironmentVariable("SESSIONNAME", If(p_Relais, "RDP-Tcp#1", Nothing))
         Environment.SetEnvironmentVariable("CLIENTNAME", If(p_Relais, "localhost", Nothing))
-        Dim lServeur As New DranoNex.claServeurVMC(lBag)
-        lServeur.Serveur_Ouvrir()
+        Dim lServeur As DranoNex.claServeurVMC = Ouvrir_Serveur(lBag, p_Port)
         Environment.SetEnvironmentVariable("SESSIONNAME", Nothing)
-        For i As Integer = 1 To 50
-            If lServeur.Serveur_Ouvert Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
         Return lServeur
-    End Function
-
-    ''' <summary>
-    ''' Sends each request line on one connection and returns each reply as read up to its "#" (and line end).
-    ''' </summary>
-    Private Shared Function Envoyer(ByVal p_Port As Integer, ByVal ParamArray p_Demandes As String()) As List(Of String)
-        Dim lReponses As New List(Of String)
-        Using lClient As New TcpClient()
-            lClient.Connect(IPAddress.Loopback, p_Port)
-            lClient.ReceiveTimeout = 30000
-            Dim lFlux As NetworkStream = lClient.GetStream()
-            For Each lDemande As String In p_Demandes
-                Dim lOctets As Byte() = Encoding.ASCII.GetBytes(lDemande & vbCrLf)
-                lFlux.Write(lOctets, 0, lOctets.Length)
-                Dim lReponse As String = ""
-                Dim lRecu(4095) As Byte
-                Do
-                    Dim lNb As Integer = lFlux.Read(lRecu, 0, lRecu.Length)
-                    If lNb = 0 Then Exit Do
-                    lReponse &= Encoding.GetEncoding("windows-1252").GetString(lRecu, 0, lNb)
-                Loop Until lReponse.TrimEnd(ControlChars.Cr, ControlChars.Lf).EndsWith("#") AndAlso Not lFlux.DataAvailable
-                lReponses.Add(lReponse)
-            Next
-        End Using
-        Return lReponses
     End Function
 
     <Fact>
@@ -82,8 +28,8 @@ Public Class RelaisTests
         Dim lRepertoire As String = Path.Combine(Path.GetTempPath(), "DranoNex.Tests.Relais")
         If Directory.Exists(lRepertoire) Then Directory.Delete(lRepertoire, True)
         Dim lPort As Integer = Port_Libre()
-        Dim lPoste As DranoNex.claServeurVMC = Ouvrir_Serveur(lPort, False, lRepertoire)
-        Dim lSession As DranoNex.claServeurVMC = Ouvrir_Serveur(lPort, True)
+        Dim lPoste As DranoNex.claServeurVMC = Ouvrir_Poste_Ou_Session(lPort, False, lRepertoire)
+        Dim lSession As DranoNex.claServeurVMC = Ouvrir_Poste_Ou_Session(lPort, True)
         Try
             Assert.Equal(lPort + 1, lSession.Numero_Port)
             Dim lReponses As List(Of String) = Envoyer(lPort + 1, "03020100NEW", "0302010210C0C", "0302010512G00014Rapport ventes",
@@ -108,7 +54,7 @@ Public Class RelaisTests
     Public Sub Relais_Requetes_En_Erreur()
         ' No workstation listens on the base port
         Dim lPort As Integer = Port_Libre()
-        Dim lSession As DranoNex.claServeurVMC = Ouvrir_Serveur(lPort, True)
+        Dim lSession As DranoNex.claServeurVMC = Ouvrir_Poste_Ou_Session(lPort, True)
         Try
             Dim lReponses As List(Of String) = Envoyer(lPort + 1, "03020100NEW", "0302010210C0C")
             Assert.StartsWith("ERROR_623 ", lReponses(0))

@@ -1,7 +1,4 @@
 Imports System.IO
-Imports System.Net
-Imports System.Net.Sockets
-Imports System.Text
 Imports ClosedXML.Excel
 
 ''' <summary>
@@ -23,48 +20,16 @@ Public Class TableurTests
         "03020130DET06Chaise0512.50",
         "03020130DET05Table06199.90"}
 
-    Private Shared Function Ouvrir_Serveur(ByVal p_Logiciel As DranoNex.eLogiciel, ByVal p_Repertoire As String, ByRef p_Port As Integer) As DranoNex.claServeurVMC
+    ''' <summary>
+    ''' Sends each request line to the server, exporting with p_Logiciel into p_Repertoire, and returns
+    ''' the replies. A last test request (000) is answered only once the deferred export of 101 has run.
+    ''' </summary>
+    Private Shared Function Envoyer(ByVal p_Logiciel As DranoNex.eLogiciel, ByVal p_Repertoire As String, ByVal ParamArray p_Demandes As String()) As List(Of String)
         Dim lBag As New DranoNex.claBag
-        Dim lEcoute As New TcpListener(IPAddress.Loopback, 0)
-        lEcoute.Start()
-        p_Port = CType(lEcoute.LocalEndpoint, IPEndPoint).Port
-        lEcoute.Stop()
-        lBag.UserGlobalSettings.Vmc_Listening_port = p_Port
         lBag.UserGlobalSettings.Tableur_Relais = False
         lBag.UserGlobalSettings.Tableur_Logiciel = p_Logiciel
         lBag.UserGlobalSettings.Tableur_Output_Directory = p_Repertoire
-        Dim lServeur As New DranoNex.claServeurVMC(lBag)
-        lServeur.Serveur_Ouvrir()
-        For i As Integer = 1 To 50
-            If lServeur.Serveur_Ouvert Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Return lServeur
-    End Function
-
-    ''' <summary>
-    ''' Sends each request line and returns the replies. A last test request (000) is answered only
-    ''' once the deferred export of 101 has run.
-    ''' </summary>
-    Private Shared Function Envoyer(ByVal p_Logiciel As DranoNex.eLogiciel, ByVal p_Repertoire As String, ByVal ParamArray p_Demandes As String()) As List(Of String)
-        Dim lPort As Integer
-        Dim lServeur As DranoNex.claServeurVMC = Ouvrir_Serveur(p_Logiciel, p_Repertoire, lPort)
-        Dim lReponses As New List(Of String)
-        Try
-            Using lClient As New TcpClient()
-                lClient.Connect(IPAddress.Loopback, lPort)
-                lClient.ReceiveTimeout = 30000
-                Dim lLecteur As New StreamReader(lClient.GetStream(), Encoding.GetEncoding("windows-1252"))
-                For Each lDemande As String In p_Demandes.Concat({"03020000"})
-                    Dim lOctets As Byte() = Encoding.GetEncoding("windows-1252").GetBytes(lDemande & vbCrLf)
-                    lClient.GetStream().Write(lOctets, 0, lOctets.Length)
-                    lReponses.Add(lLecteur.ReadLine())
-                Next
-            End Using
-        Finally
-            lServeur.Serveur_Fermer()
-        End Try
-        Return lReponses
+        Return Interroger(lBag, p_Demandes.Concat({"03020000"}).ToArray)
     End Function
 
     Private Shared Function Repertoire_Vide(ByVal p_Nom As String) As String
@@ -77,7 +42,7 @@ Public Class TableurTests
     Public Sub Export_OpenXML_Fichier_Xlsx()
         Dim lRepertoire As String = Repertoire_Vide("DranoNex.Tests.OpenXML")
         Dim lReponses As List(Of String) = Envoyer(DranoNex.eLogiciel.Excel, lRepertoire, _Sequence.Concat({"03020195XLSX06Ventes", "03020101QUIT"}).ToArray)
-        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#", r))
+        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#" & vbCrLf, r))
         Using lClasseur As New XLWorkbook(Path.Combine(lRepertoire, "ventes.xlsx"))
             Dim lFeuille As IXLWorksheet = lClasseur.Worksheet("Export")
             Assert.Equal("Rapport ventes", lFeuille.Cell("B1").GetString())
@@ -95,7 +60,7 @@ Public Class TableurTests
         Dim lFichier As String = Path.Combine(Path.GetTempPath(), "ExcelStandIn", "Classeur1.txt")
         If File.Exists(lFichier) Then File.Delete(lFichier)
         Dim lReponses As List(Of String) = Envoyer(DranoNex.eLogiciel.Excel, "", _Sequence.Concat({"03020101AFF"}).ToArray)
-        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#", r))
+        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#" & vbCrLf, r))
         Dim lLignes As String() = File.ReadAllLines(lFichier)
         Assert.Equal("[Export]", lLignes(0))
         Assert.Contains("B1" & vbTab & "Rapport ventes" & vbTab & "@", lLignes)
@@ -109,7 +74,7 @@ Public Class TableurTests
         Dim lFichier As String = Path.Combine(Path.GetTempPath(), "OoCalcStandIn", "SansNom1.txt")
         If File.Exists(lFichier) Then File.Delete(lFichier)
         Dim lReponses As List(Of String) = Envoyer(DranoNex.eLogiciel.OpenOfficeCalc, "", _Sequence.Concat({"03020101AFF"}).ToArray)
-        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#", r))
+        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#" & vbCrLf, r))
         Dim lLignes As String() = File.ReadAllLines(lFichier)
         Assert.Equal("[Export]", lLignes(0))
         Assert.Contains("B1" & vbTab & "Rapport ventes" & vbTab & "@", lLignes)
@@ -123,7 +88,7 @@ Public Class TableurTests
         Dim lReponses As List(Of String) = Envoyer(DranoNex.eLogiciel.Excel, "", "0302010210C0C", "03020100NOUVEAU", "03020100NEW", "03020150")
         Assert.StartsWith("ERROR_3001 ", lReponses(0))
         Assert.StartsWith("ERROR_3004 ", lReponses(1))
-        Assert.Equal("0OK_000#", lReponses(2))
+        Assert.Equal("0OK_000#" & vbCrLf, lReponses(2))
         Assert.StartsWith("ERROR_603 ", lReponses(3))
     End Sub
 
