@@ -54,6 +54,15 @@ Public Class frmArtios
         Me.Text = _oLocal.GetText(Asy.IdRes, "_#0189", "%1 - Interface ArtiosCAD", "DranoNex")
         Me.ClientSize = New Size(640, 520)
         Me.StartPosition = FormStartPosition.CenterScreen
+        ' State, position and size come from preferences.artios; the window is maximized while
+        ' nothing has been kept there.
+        With _oBag.UserGlobalSettings
+            If .Artios_Width > 0 AndAlso .Artios_Height > 0 Then
+                Me.StartPosition = FormStartPosition.Manual
+                Me.Bounds = New Rectangle(.Artios_Left, .Artios_Top, .Artios_Width, .Artios_Height)
+            End If
+            Me.WindowState = CType(.Artios_WindowState, FormWindowState)
+        End With
 
         lbl_Etude.Dock = DockStyle.Top
         lbl_Etude.Height = 30
@@ -93,6 +102,23 @@ Public Class frmArtios
         If l_File_Name <> "" AndAlso IO.File.Exists(l_Path) Then
             pic_Etude.Image = New Bitmap(New IO.MemoryStream(IO.File.ReadAllBytes(l_Path)))
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the state, position and size of the window (its normal frame when maximized or
+    ''' minimized) in preferences.artios and saves them for the next request 030.
+    ''' </summary>
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        Dim v_Cadre As Rectangle = If(Me.WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
+        With _oBag.UserGlobalSettings
+            .Artios_WindowState = Me.WindowState
+            .Artios_Top = v_Cadre.Top
+            .Artios_Left = v_Cadre.Left
+            .Artios_Width = v_Cadre.Width
+            .Artios_Height = v_Cadre.Height
+            .Save()
+        End With
+        MyBase.OnFormClosed(e)
     End Sub
 
     Private Sub btn_Proprietes_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Proprietes.Click

@@ -425,12 +425,14 @@ Partial Public Class frmConfig
     ''' <summary>
     ''' Annuler: nothing is written, and the settings object is reloaded from its files. This drops
     ''' the edits of the observer list and the Artios folder taken by txt_RepertoireArtios.Validated,
-    ''' whose environments are then reloaded from the saved folder.
+    ''' whose environments are then reloaded from the saved folder. The box gets the saved folder
+    ''' back, so a Validated raised while the form closes changes nothing.
     ''' </summary>
     Private Sub Formulaire_Saisie_Annuler()
         Dim v_Repertoire As String = _oBag.UserGlobalSettings.Artios_Config_Directory
 
         _oBag.UserGlobalSettings.Load()
+        txt_RepertoireArtios.BoxText = _oBag.UserGlobalSettings.Artios_Config_Directory
         _ObservateurModifie = False
         If v_Repertoire <> _oBag.UserGlobalSettings.Artios_Config_Directory Then
             Artios_Liste_Charger(True)

@@ -23,6 +23,14 @@ Public Class VSDataGrid
     Public Property ExportLinesStepMessage As String
     Public Property ExportStartStepMessage As String
     Public Property ExportWriteStepMessage As String
+
+    ''' <summary>Ligne courante de la grille ; -1 quand elle ne montre aucune ligne.</summary>
+    Public Shadows ReadOnly Property CurrentRowIndex As Integer
+        Get
+            If ListManager Is Nothing OrElse ListManager.Count = 0 Then Return -1
+            Return MyBase.CurrentRowIndex
+        End Get
+    End Property
 #End Region
 
 #Region "Methodes"

@@ -49,4 +49,20 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DataGrid_Sans_Ligne_Na_Pas_De_Ligne_Courante()
+        Dim v_Table As New DataTable
+        v_Table.Columns.Add("nom")
+        Dim v_Grille As New VSDataGrid With {.DataSource = v_Table}
+        Using v_Form As New Form With {.ShowInTaskbar = False}
+            v_Form.Controls.Add(v_Grille)
+            v_Form.Show()
+            Assert.Equal(-1, v_Grille.CurrentRowIndex)
+            v_Table.Rows.Add("a")
+            v_Table.Rows.Add("b")
+            DirectCast(v_Grille, DataGrid).CurrentRowIndex = 1
+            Assert.Equal(1, v_Grille.CurrentRowIndex)
+        End Using
+    End Sub
+
 End Class
