@@ -486,7 +486,11 @@ Partial Public Class frmConfig
             .AllowNew = False
         End With
 
-        Artios_Liste_Init_Grille()
+        Liste_Init_Grille(gri_ListeConfigArtios, _oBag.dsConfigArtios.CONFIG_ARTIOS.TableName,
+                          ("#", _oBag.dsConfigArtios.CONFIG_ARTIOS.NUM_CONFIGColumn.ColumnName, 40, False),
+                          (_oLocal.GetText(Asy.IdRes, "_#0110", "Nom de l'environnement"), _oBag.dsConfigArtios.CONFIG_ARTIOS.NOM_ENVColumn.ColumnName, 200, True),
+                          (_oLocal.GetText(Asy.IdRes, "_#0111", "Machine hôte (hostname)"), _oBag.dsConfigArtios.CONFIG_ARTIOS.VOLUME_HOSTNAMEColumn.ColumnName, 200, False),
+                          (_oLocal.GetText(Asy.IdRes, "_#0116", "Nom du serveur (ou adresse IP)"), _oBag.dsConfigArtios.CONFIG_ARTIOS.ARTIOS_HOSTNAMEColumn.ColumnName, 200, False))
         With gri_ListeConfigArtios
             .DataSource = _dv_ListeConfigArtios
             .DataMember = "" ' Rafraîchit la grille quand elle a déjà été liée une fois.
@@ -494,61 +498,41 @@ Partial Public Class frmConfig
         End With
     End Sub
 
-    Private Sub Artios_Liste_Init_Grille()
+    ''' <summary>
+    ''' Table style of the two lists: read-only, solid lines, column headers and no row headers; one
+    ''' column per (header, field, width, autosize), drawn in the grid's row colours.
+    ''' </summary>
+    Private Shared Sub Liste_Init_Grille(ByVal p_Grille As VSDataGrid, ByVal p_Table As String, ByVal ParamArray p_Colonnes() As (Entete As String, Champ As String, Largeur As Integer, Autosize As Boolean))
         Dim v_TableStyle As New DataGridTableStyle
         Dim i_Column As Integer = 0
-        Dim v_tab_Columns(3) As VSDataGridTextBoxColumn
+        Dim v_tab_Columns(p_Colonnes.Length - 1) As VSDataGridTextBoxColumn
 
-        For i_Column = 0 To 3
+        For i_Column = 0 To p_Colonnes.Length - 1
             v_tab_Columns(i_Column) = New VSDataGridTextBoxColumn(i_Column)
-            AddHandler v_tab_Columns(i_Column).CellFormat, AddressOf Artios_Grille_FormatterCellules
+            AddHandler v_tab_Columns(i_Column).CellFormat, Sub(sender As Object, e As VSFormatCellEventArgs) p_Grille.SetRowBrushes(e)
         Next
 
-        gri_ListeConfigArtios.TableStyles.Clear()
+        p_Grille.TableStyles.Clear()
         With v_TableStyle
             .GridColumnStyles.AddRange(v_tab_Columns)
             .GridLineStyle = DataGridLineStyle.Solid
-            .MappingName = _oBag.dsConfigArtios.CONFIG_ARTIOS.TableName
+            .MappingName = p_Table
             .ReadOnly = True
             .RowHeadersVisible = False
             .ColumnHeadersVisible = True
             .AllowSorting = False
         End With
 
-        With gri_ListeConfigArtios
-            .TableStyles.Add(v_TableStyle)
-
-            With v_tab_Columns(0)
-                .HeaderText = "#"
-                .MappingName = _oBag.dsConfigArtios.CONFIG_ARTIOS.NUM_CONFIGColumn.ColumnName
-                .Width = 40
-                .Autosize = False
+        p_Grille.TableStyles.Add(v_TableStyle)
+        For i_Column = 0 To p_Colonnes.Length - 1
+            With v_tab_Columns(i_Column)
+                .HeaderText = p_Colonnes(i_Column).Entete
+                .MappingName = p_Colonnes(i_Column).Champ
+                .Width = p_Colonnes(i_Column).Largeur
+                .Autosize = p_Colonnes(i_Column).Autosize
             End With
-            With v_tab_Columns(1)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0110", "Nom de l'environnement")
-                .MappingName = _oBag.dsConfigArtios.CONFIG_ARTIOS.NOM_ENVColumn.ColumnName
-                .Width = 200
-                .Autosize = True
-            End With
-            With v_tab_Columns(2)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0111", "Machine hôte (hostname)")
-                .MappingName = _oBag.dsConfigArtios.CONFIG_ARTIOS.VOLUME_HOSTNAMEColumn.ColumnName
-                .Width = 200
-                .Autosize = False
-            End With
-            With v_tab_Columns(3)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0116", "Nom du serveur (ou adresse IP)")
-                .MappingName = _oBag.dsConfigArtios.CONFIG_ARTIOS.ARTIOS_HOSTNAMEColumn.ColumnName
-                .Width = 200
-                .Autosize = False
-            End With
-
-            .CalcAutosize()
-        End With
-    End Sub
-
-    Private Sub Artios_Grille_FormatterCellules(ByVal sender As Object, ByVal e As VSFormatCellEventArgs)
-        gri_ListeConfigArtios.SetRowBrushes(e)
+        Next
+        p_Grille.CalcAutosize()
     End Sub
 
     Private Sub Artios_Config_Nouveau()
@@ -615,69 +599,16 @@ Partial Public Class frmConfig
             .AllowNew = False ' Rows are added through frmConfigObservateur only.
         End With
 
-        Observateur_Liste_Init_Grille()
+        Liste_Init_Grille(gri_ListeObservateur, _dv_ListeObservateur.Table.TableName,
+                          ("#", "num_config", 40, False),
+                          (_oLocal.GetText(Asy.IdRes, "_#0289", "Répertoire"), "directory", 300, True),
+                          (_oLocal.GetText(Asy.IdRes, "_#0290", "Masque"), "file_mask", 100, False),
+                          (_oLocal.GetText(Asy.IdRes, "_#0440", "Imprimante"), "printer_name", 200, False))
         With gri_ListeObservateur
             .DataSource = _dv_ListeObservateur
             .DataMember = "" ' Rafraîchit la grille quand elle a déjà été liée une fois.
             If _dv_ListeObservateur.Count > 0 Then .Select(0)
         End With
-    End Sub
-
-    Private Sub Observateur_Liste_Init_Grille()
-        Dim v_TableStyle As New DataGridTableStyle
-        Dim i_Column As Integer = 0
-        Dim v_tab_Columns(3) As VSDataGridTextBoxColumn
-
-        For i_Column = 0 To 3
-            v_tab_Columns(i_Column) = New VSDataGridTextBoxColumn(i_Column)
-            AddHandler v_tab_Columns(i_Column).CellFormat, AddressOf Observateur_Grille_FormatterCellules
-        Next
-
-        gri_ListeObservateur.TableStyles.Clear()
-        With v_TableStyle
-            .GridColumnStyles.AddRange(v_tab_Columns)
-            .GridLineStyle = DataGridLineStyle.Solid
-            .MappingName = _dv_ListeObservateur.Table.TableName
-            .ReadOnly = True
-            .RowHeadersVisible = False
-            .ColumnHeadersVisible = True
-            .AllowSorting = False
-        End With
-
-        With gri_ListeObservateur
-            .TableStyles.Add(v_TableStyle)
-
-            With v_tab_Columns(0)
-                .HeaderText = "#"
-                .MappingName = "num_config"
-                .Width = 40
-                .Autosize = False
-            End With
-            With v_tab_Columns(1)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0289", "Répertoire")
-                .MappingName = "directory"
-                .Width = 300
-                .Autosize = True
-            End With
-            With v_tab_Columns(2)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0290", "Masque")
-                .MappingName = "file_mask"
-                .Width = 100
-                .Autosize = False
-            End With
-            With v_tab_Columns(3)
-                .HeaderText = _oLocal.GetText(Asy.IdRes, "_#0440", "Imprimante")
-                .MappingName = "printer_name"
-                .Width = 200
-                .Autosize = False
-            End With
-
-            .CalcAutosize()
-        End With
-    End Sub
-
-    Private Sub Observateur_Grille_FormatterCellules(ByVal sender As Object, ByVal e As VSFormatCellEventArgs)
-        gri_ListeObservateur.SetRowBrushes(e)
     End Sub
 
     ''' <summary>
