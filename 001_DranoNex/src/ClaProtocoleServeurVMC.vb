@@ -198,9 +198,9 @@ Public Class claProtocoleServeurVMC
         Try
           f_demande_test(p_Dialogue)
         Catch ex As Exception
-          ' A failure is only logged to the console. Reponse_Serveur keeps whatever was written
-          ' before the exception, and no error code is added.
+          ' A failure replaces the reply with ERROR_604, so the client always gets a status.
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_test : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       ' These ranges compare strings, not numbers. They rely on Code_Demande being exactly three
       ' digits; for example, "15" would also fall between "100" and "199".
@@ -209,6 +209,7 @@ Public Class claProtocoleServeurVMC
           f_demande_Export_Tableur(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Export_Tableur : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case Else
         ' Code requête inconnu
@@ -236,36 +237,42 @@ Public Class claProtocoleServeurVMC
           f_demande_test(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_test : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "001"
         Try
           f_demande_version_VMC(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_version_VMC : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "010" To "099"
         Try
           f_demande_Artios(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Artios : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "100" To "199"
         Try
           f_demande_Export_Tableur(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Export_Tableur : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "200" To "299"
         Try
           f_demande_Interface(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Interface : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "999"
         Try
           f_demande_fermeture_VMC(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_fermeture_VMC : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case Else
         ' Code requête inconnu
@@ -297,24 +304,28 @@ Public Class claProtocoleServeurVMC
           f_demande_test(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_test : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "001"
         Try
           f_demande_version_VMC(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_version_VMC : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "100" To "199"
         Try
           f_demande_Export_Tableur(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Export_Tableur : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case "300" To "399"
         Try
           f_demande_Geolocalisation(p_Dialogue)
         Catch ex As Exception
           p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Geolocalisation : " & ex.Message
+          p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
         End Try
       Case Else
         ' Code requête inconnu
@@ -342,18 +353,21 @@ Public Class claProtocoleServeurVMC
                     f_demande_test(p_Dialogue)
                 Catch ex As Exception
                     p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_test : " & ex.Message
+                    p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
                 End Try
             Case "001"
                 Try
                     f_demande_version_VMC(p_Dialogue)
                 Catch ex As Exception
                     p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_version_VMC : " & ex.Message
+                    p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
                 End Try
             Case "100" To "199"
                 Try
                     f_demande_Export_Tableur(p_Dialogue)
                 Catch ex As Exception
                     p_Dialogue.Message_Console = "[604] Internal Error - ProtocoleServeurVMC.f_demande_Export_Tableur : " & ex.Message
+                    p_Dialogue.Reponse_Serveur = "ERROR_604 (Internal Error : " & ex.Message & ")"
                 End Try
             Case Else
                 ' Code requête inconnu
@@ -525,6 +539,8 @@ Public Class claProtocoleServeurVMC
             ' needs a session already open by an earlier "100", otherwise it gets ERROR_620 or
             ' ERROR_3001.
             If p_Dialogue.Code_Demande = "100" Then
+                ' A session left open by an earlier "100" is closed before the new one starts.
+                If _oBag.Relais IsNot Nothing Then _oBag.Relais.Deconnexion_Serveur()
                 _oBag.Relais = New claClientRelais(_oBag, _oServeurVMC)
                 If Not _oBag.Relais.Connexion_Serveur(p_Dialogue) Then
                     ' The relay is cleared on a failed connection, so later requests report
@@ -574,10 +590,20 @@ Public Class claProtocoleServeurVMC
 
     Private Sub f_demande_Interface(ByRef p_Dialogue As claDialogue)
 
+        Dim szMessage As String = ""
+
         Select Case p_Dialogue.Code_Demande
             Case "200"
                 ' Son
                 f_traitement_Son(p_Dialogue)
+            Case Else
+                ' Code requête inconnu
+                szMessage = _oLocal.GetText(Asy.IdRes, _
+                                            "_#0319", _
+                                            "Erreur protocole : Code Requete inconnu (%1)", _
+                                            New String() {p_Dialogue.Code_Demande})
+                p_Dialogue.Reponse_Serveur = "ERROR_603 (" & szMessage & ")"
+                p_Dialogue.Message_Console = "[603] " & szMessage
         End Select
 
     End Sub

@@ -371,11 +371,17 @@ Public Class claServeurVMC
         '=============================================================================
         Dim oDialogue As claDialogue
         Dim oProtoServeur As New claProtocoleServeurVMC(_oBag, Me)
+        Dim ex As Exception
 
         '-----------------------------------------------------------------------------
 
         oDialogue = New claDialogue(p_Traitement_Differe)
-        oProtoServeur.Executer_Traitement_Differe(oDialogue)
+        ' A failure is logged, so it never ends the listening thread and the process with it.
+        Try
+            oProtoServeur.Executer_Traitement_Differe(oDialogue)
+        Catch ex
+            Console_Ecrire_Erreur("Internal Error - ServeurVMC.Executer_Traitement_Differe : " & ex.Message)
+        End Try
         If oDialogue.Message_Console.Length > 0 Then
             Console_Ecrire_Message(oDialogue.Message_Console, oDialogue.Niveau_Message)
         End If
@@ -632,7 +638,9 @@ Public Class claServeurVMC
         If Not String.IsNullOrWhiteSpace(p_Message_Console) Then
 
             ' The window queue holds at most 500 entries. When it is full, the oldest entry is
-            ' dropped before the new one is added.
+            ' dropped before the new one is added. Several threads write here and the window
+            ' reads: the queue is locked while it changes.
+            SyncLock _Queue_Messages
             If _Queue_Messages.Count >= 500 Then
                 _Queue_Messages.Dequeue()
             End If
@@ -641,6 +649,7 @@ Public Class claServeurVMC
             ' '>' and the message. The window side can split on the first character and the
             ' first '>'.
             _Queue_Messages.Enqueue(p_Niveau_Message & Time.ToShortDateString & " " & Time.ToShortTimeString & ">" & p_Message_Console)
+            End SyncLock
 
         End If
     End Sub

@@ -140,8 +140,13 @@ Public Class claClientArtios
             If p_With_Quote Then
                 ' After the 3-digit config number, a quote request holds 8 characters of quote
                 ' base at 3..10, then two 3-digit numbers at 11..13 and 14..16, written without
-                ' leading zeros. "ABCDEFGH" + "002" + "010" gives "ABCDEFGH.2.10". Only 4
-                ' characters are checked above, so the request must reach these offsets.
+                ' leading zeros. "ABCDEFGH" + "002" + "010" gives "ABCDEFGH.2.10". A request that
+                ' does not reach these offsets and its quantity field is incomplete.
+                If p_Dialogue.Demande_Client.Length < 43 OrElse _
+                   p_Dialogue.Demande_Client.Length < 43 + Val(p_Dialogue.Demande_Client.Substring(41, 2)) Then
+                    f_Message_Chaine_incomplete(p_Dialogue)
+                    Exit Sub
+                End If
                 sQuote_Name = p_Dialogue.Demande_Client.Substring(3, 8) & "." & _
                     Format(Val(p_Dialogue.Demande_Client.Substring(11, 3)), "##0") & _
                     "." & Format(Val(p_Dialogue.Demande_Client.Substring(14, 3)), "##0")
@@ -208,6 +213,11 @@ Public Class claClientArtios
         If p_Standard Then
 
             If p_With_Quote Then
+                If p_Dialogue.Demande_Client.Length < 43 OrElse _
+                   p_Dialogue.Demande_Client.Length < 43 + Val(p_Dialogue.Demande_Client.Substring(41, 2)) Then
+                    f_Message_Chaine_incomplete(p_Dialogue)
+                    Exit Sub
+                End If
                 sQuote_Name = p_Dialogue.Demande_Client.Substring(3, 8) & "." & _
                     Format(Val(p_Dialogue.Demande_Client.Substring(11, 3)), "##0") & _
                     "." & Format(Val(p_Dialogue.Demande_Client.Substring(14, 3)), "##0")
@@ -269,16 +279,16 @@ Public Class claClientArtios
         Dim oRowConfigArtios As dsConfigArtios0.CONFIG_ARTIOSRow = f_Lire_Row_Config_Artios(p_Dialogue)
         If oRowConfigArtios Is Nothing Then Exit Sub
 
-        ' Prepending twice puts the quote flag first and the standard flag second. Standard only
-        ' gives "01", standard with quote gives "11", and neither gives "00". The quote flag is 1
-        ' only together with p_Standard.
-        If p_Standard Then
+        ' Prepending twice puts the standard flag first and the quote flag second, as
+        ' Demande_Generation_Chargement sends them. Standard only gives "10", standard with quote
+        ' gives "11", and neither gives "00". The quote flag is 1 only together with p_Standard.
+        If p_Standard And p_With_Quote Then
             p_Dialogue.Demande_Client = "1" & p_Dialogue.Demande_Client
         Else
             p_Dialogue.Demande_Client = "0" & p_Dialogue.Demande_Client
         End If
 
-        If p_Standard And p_With_Quote Then
+        If p_Standard Then
             p_Dialogue.Demande_Client = "1" & p_Dialogue.Demande_Client
         Else
             p_Dialogue.Demande_Client = "0" & p_Dialogue.Demande_Client
@@ -333,7 +343,8 @@ Public Class claClientArtios
         End If
 
         'Si la variable exist dans le fichier XML chargé
-        If f_Lire_Variable_XML(p_Dialogue.Demande_Client, sValeurVariable, CInt(sNumRef)) Then
+        ' Val reads an empty or non-numeric prefix as reference 0.
+        If f_Lire_Variable_XML(p_Dialogue.Demande_Client, sValeurVariable, CInt(Val(sNumRef))) Then
             iLenValeur = sValeurVariable.Length
             ' The reply is "OK_", then the value length on at least 3 digits, then the value.
             ' "120" gives "OK_003120". PadLeft never truncates, so a value longer than 999
@@ -725,11 +736,12 @@ Public Class claClientArtios
         End If
         'on remplie la nouvelle variable oXmlEtudeArtios avec les donnees du fichier xml
         Try
-            ' XmlEtudeArtios is replaced before loading. When Load_ThisPath throws, it holds the
-            ' new manager rather than Nothing or the previous study.
+            ' XmlEtudeArtios is replaced before loading. When Load_ThisPath throws, no study is
+            ' loaded any more, so a variable request gets ERROR_2005.
             _oBag.XmlEtudeArtios = New claXmlIniManager
             _oBag.XmlEtudeArtios.Load_ThisPath(sFichierDesign)
         Catch
+            _oBag.XmlEtudeArtios = Nothing
             sMessage = "[f_charger_etude_Artios] Error loading XML file : " & sFichierDesign
             _oServeurVMC.Console_Ecrire_Erreur_Artios(sMessage)
             Return False

@@ -245,6 +245,7 @@ Public Class claClientRelais
                 p_Dialogue.Reponse_Serveur = "ERROR_626 (" & _Message_Erreur & ")"
                 p_Dialogue.Message_Console = _Message_Erreur
                 _oServeurVMC.Console_Ecrire_Erreur(p_Dialogue.Message_Console)
+                Return False
             End If
         End If
 

@@ -48,6 +48,9 @@ Public Class claObservateur
 
     Public Sub Arreter_Surveillance()
         Dim Watcher As FileSystemWatcher
+        ' The watcher thread may still be building the list (a slow network folder): it is
+        ' waited for, so every watcher it adds is released here.
+        If _Thread IsNot Nothing Then _Thread.Join()
         For Each Watcher In _Watchers
             Try
                 RemoveHandler Watcher.Created, AddressOf f_event_Watcher_Created
@@ -153,21 +156,29 @@ Public Class claObservateur
     Private Sub f_event_Watcher_Created(ByVal sender As Object, ByVal e As IO.FileSystemEventArgs)
         Dim Watcher As claWatcher = CType(sender, claWatcher)
         Watcher.FilePath = e.FullPath
-        f_event_EndOfCreate(Watcher)
+        ' The path of this event goes on by itself: events of one watcher can run at the same time,
+        ' and the watcher's FilePath then holds another file.
+        f_event_EndOfCreate(Watcher, e.FullPath)
     End Sub
 
-    Private Sub f_event_EndOfCreate(ByVal p_Watcher As claWatcher)
-        RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Nouveau fichier détecté              : " & p_Watcher.FilePath, "I", True))
+    Private Sub f_event_EndOfCreate(ByVal p_Watcher As claWatcher, ByVal p_FilePath As String)
+        RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Nouveau fichier détecté              : " & p_FilePath, "I", True))
         Dim bgw As New BackgroundWorker() With {.WorkerReportsProgress = False, .WorkerSupportsCancellation = True}
         AddHandler bgw.DoWork, AddressOf f_event_WaitForEndOfCreate
-        bgw.RunWorkerAsync(p_Watcher)
+        bgw.RunWorkerAsync(New Object() {p_Watcher, p_FilePath})
     End Sub
 
     Private Sub f_event_WaitForEndOfCreate(sender As Object, e As DoWorkEventArgs)
-        Dim Watcher As claWatcher = CType(e.Argument, claWatcher)
+        Dim Watcher As claWatcher = CType(e.Argument(0), claWatcher)
+        Dim FilePath As String = CStr(e.Argument(1))
         ' This runs on the BackgroundWorker thread, so the watcher callback returns at once while
-        ' the file is still arriving.
-        If f_Wait_EndOfCreate(Watcher.FilePath) Then Action_Imprimer_PDF(Watcher)
+        ' the file is still arriving. The worker has no completion handler: a failure, such as a
+        ' file removed while it is watched, is reported here.
+        Try
+            If f_Wait_EndOfCreate(FilePath) Then Action_Imprimer_PDF(Watcher, FilePath)
+        Catch ex As Exception
+            RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Erreur sur le fichier : " & FilePath & vbCrLf & ex.Message, "?", False))
+        End Try
     End Sub
 
     ''' <summary>
@@ -231,7 +242,7 @@ Public Class claObservateur
         Return Res
     End Function
 
-    Private Sub Action_Imprimer_PDF(ByVal p_Watcher As claWatcher)
+    Private Sub Action_Imprimer_PDF(ByVal p_Watcher As claWatcher, ByVal p_FilePath As String)
         Try
             Dim LanceurPath As String = _oBag.UserGlobalSettings.Observateur_PDFReader_Path
             If String.IsNullOrWhiteSpace(LanceurPath) Then
@@ -240,12 +251,16 @@ Public Class claObservateur
                 ' Double quotes are stripped so the path and the printer name each stay a single
                 ' quoted argument. For example, C:\in\a.pdf and Office give /t "C:\in\a.pdf"
                 ' "Office".
-                Dim Arguments As String = String.Format("/t {0} {1}", """" & Replace(p_Watcher.FilePath, """", "") & """", """" & Replace(p_Watcher.PrinterName, """", "") & """")
-                f_Executer_Shell("print", LanceurPath, Arguments)
-                RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Lancement de l'impression du fichier : " & p_Watcher.FilePath, "I", True))
+                Dim Arguments As String = String.Format("/t {0} {1}", """" & Replace(p_FilePath, """", "") & """", """" & Replace(p_Watcher.PrinterName, """", "") & """")
+                ' A reader that cannot be started is reported as an error, not as a launch.
+                If f_Executer_Shell("print", LanceurPath, Arguments) Then
+                    RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Lancement de l'impression du fichier : " & p_FilePath, "I", True))
+                Else
+                    RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Erreur au lancement de l'impression du fichier : " & p_FilePath & vbCrLf & LanceurPath, "?", False))
+                End If
             End If
         Catch ex As Exception
-            RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Erreur au lancement de l'impression du fichier : " & p_Watcher.FilePath & vbCrLf & ex.Message, "?", False))
+            RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Erreur au lancement de l'impression du fichier : " & p_FilePath & vbCrLf & ex.Message, "?", False))
         End Try
     End Sub
 

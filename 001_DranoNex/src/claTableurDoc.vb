@@ -110,7 +110,7 @@ Public Class claTableurDoc
 
     Public ReadOnly Property CouleurDefaut_FondTotalGeneral() As System.Drawing.Color
         Get
-            CouleurDefaut_FondTotalGeneral = _CouleurDefaut_FondTitreColonne
+            CouleurDefaut_FondTotalGeneral = _CouleurDefaut_FondTotalGeneral
         End Get
     End Property
 

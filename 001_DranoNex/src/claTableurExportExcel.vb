@@ -93,9 +93,10 @@ Public Class claTableurExportExcel
             _Phase_Tableur = "Open File"
             _oExcelBook = _oExcelApp.Workbooks.Open(_oDoc.Chemin_Fichier_Sortie)
         Catch
-            _oExcelApp = Nothing
+            ' Excel is kept, so f_Fin_Export still quits the instance this export started.
+            _oExcelBook = Nothing
             v_err = _oLocal.GetText(Asy.IdRes, "_#0397", "Echec à l'ouverture du fichier %1", {_oDoc.Chemin_Fichier_Sortie})
-            p_Dialogue.Reponse_Serveur = "ERROR_3002 (" & v_err & ")"
+            p_Dialogue.Reponse_Serveur = "ERROR_3014 (" & v_err & ")"
             p_Dialogue.Message_Console = "[3014] " & v_err
             Return False
         End Try
@@ -161,7 +162,8 @@ Public Class claTableurExportExcel
             Select Case _oDoc.Option_Fin_Document
                 Case "AFF"
                     _Phase_Tableur = "Show Workbook"
-                    If _oExcelApp.WindowState = 2 Then _oExcelApp.WindowState = 0
+                    ' xlMinimized (-4140) is restored to xlNormal (-4143).
+                    If _oExcelApp.WindowState = -4140 Then _oExcelApp.WindowState = -4143
                     _flag_Ouvrir_Excel = True
                 Case "QUIT"
                     _Phase_Tableur = "Close Workbook"

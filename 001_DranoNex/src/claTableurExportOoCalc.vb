@@ -143,7 +143,9 @@ Public Class claTableurExportOoCalc
     Private Sub f_Fin_Export()
         If _ooDesktop IsNot Nothing Then
             Try
-                If _ooBook IsNot Nothing Then _ooBook.UnlockControllers()
+                ' Only a book left open is unlocked: the one closed by QUIT would throw, and
+                ' Terminate would be skipped.
+                If _ooBook IsNot Nothing AndAlso _flag_Ouvrir_OpenOffice Then _ooBook.UnlockControllers()
                 ' The application is terminated only when this export started it and the document
                 ' is not meant to stay open. Every failure path sets _flag_Ouvrir_OpenOffice to
                 ' True, so a partly filled document is left running instead of being shut down

@@ -78,7 +78,7 @@ Public Class claWinMain
 
             Dim l_frmErreur As New CalreVo.Kernel.frmErreur()
             l_frmErreur.AppName = "DranoNex"
-            l_frmErreur.Version = _oBag.GlobalInfo.VL1 & "." & _oBag.GlobalInfo.VL2 & "." & _oBag.GlobalInfo.VL3
+            If _oBag IsNot Nothing Then l_frmErreur.Version = _oBag.GlobalInfo.VL1 & "." & _oBag.GlobalInfo.VL2 & "." & _oBag.GlobalInfo.VL3
             l_frmErreur.Organisation = ""
             l_frmErreur.SmtpServer = ""
             l_frmErreur.SmtpPort = 0
@@ -303,8 +303,9 @@ Public Class claWinMain
         For Each l_FichierSource In l_Tableau_Fichiers
             Dim l_ModifierFichierCible As Boolean = False
 
-            ' Déterminer le fichier cible
-            l_RepertoireCible = p_Repertoire_Destination & Replace(Path.GetDirectoryName(l_FichierSource), p_Repertoire_Source, "")
+            ' Déterminer le fichier cible : seul le début du chemin, le répertoire source (avec ou
+            ' sans séparateur final), est retiré
+            l_RepertoireCible = p_Repertoire_Destination & Path.GetDirectoryName(l_FichierSource).Substring(p_Repertoire_Source.TrimEnd("\"c, "/"c).Length)
             l_FichierCible = Path.GetFileName(l_FichierSource)
             l_ChampTraite = Path.Combine(l_RepertoireCible, l_FichierCible)
 
@@ -318,9 +319,12 @@ Public Class claWinMain
                     Try
                         Kill(l_ChampTraite)
                     Catch ex As Exception
-                        ' If the old target cannot be deleted, the copy is skipped without any log
-                        ' entry and the old file remains.
+                        ' If the old target cannot be deleted, the copy is skipped, logged, and the
+                        ' old file remains.
                         l_ModifierFichierCible = False
+                        _oServeurVMC.Console_Ecrire_Erreur(_oLocal.GetText(Asy.IdRes, "_#0337", "Impossible de copier le fichier : %1", l_FichierCible))
+                        l_Txt_Erreur = "Fichier cible  = " & l_ChampTraite & vbCrLf & "Erreur = " & ex.Message
+                        _oServeurVMC.Console_Ecrire_Pile_Erreur_Trace(l_Txt_Erreur)
                     End Try
                 End If
             Else

@@ -86,7 +86,8 @@ Public Class claWinTimer
 	End Sub '=================================================================
 
 	Private Sub f_TimerGeneral_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
-		_TimerGeneral.Enabled = True
+		' Arreter may have released the timer while the worker ran: it then stays stopped.
+		If _TimerGeneral IsNot Nothing Then _TimerGeneral.Enabled = True
 
 	End Sub
 

@@ -350,6 +350,7 @@ Public Class frmArtiosChamp
         Else
             Champ_Parametrable_Modifier_Row()
         End If
+        _SaisieEnregistree = True
         Return True
     End Function
 
@@ -615,6 +616,7 @@ Public Class frmArtiosChamp
         If oFilter.ShowDialog() <> System.Windows.Forms.DialogResult.None Then
             txt_Zone_Volume.Text = oFilter._Zone_Volume
         End If
+        oFilter.Dispose()
     End Sub
 
     Private Sub cmb_Zone_LCO_RightButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles cmb_Zone_LCO.RightButtonClick

@@ -583,8 +583,8 @@ Public Class frmArtiosConfiguration
         Return False
       End If
       ' "0" is also what Formulaire_Agencer writes when the box is unticked, so a ticked box with
-      ' no width is rejected here.
-      If txt_VoluEdit_Width.BoxText = 0 Then
+      ' no width, empty or 0, is rejected here.
+      If Val(txt_VoluEdit_Width.BoxText) = 0 Then
         ' Test 36: La largeur de l'image VoluEdit est saisie.
         MsgBox(_oLocal.GetText(Asy.IdRes, "_#0175", "La largeur de l'image VoluEdit doit être renseignée"), MsgBoxStyle.Critical, Me.Text)
         txt_VoluEdit_Width.Focus()
@@ -648,6 +648,7 @@ Public Class frmArtiosConfiguration
     _ModeSaisie = eModeSaisie.Modification
     Formulaire_Saisie_Charger(_Num_Config)
     _oBag.Flag_dsConfigArtios_Modifie = True
+    _SaisieEnregistree = True
     Return True
 
   End Function
@@ -945,6 +946,7 @@ Public Class frmArtiosConfiguration
     ' into the empty view it shows.
     gri_ListeChamps.DataSource = Nothing
     v_Form.ShowDialog()
+    v_Form.Dispose()
     Artios_Champs_Parametrables_Charger()
 
   End Sub
@@ -954,8 +956,8 @@ Public Class frmArtiosConfiguration
     Dim v_Mode As eModeSaisie
     Dim v_Num_Champ As Integer
 
-    v_Form = New frmArtiosChamp(_oBag, _Num_Config)
     If gri_ListeChamps.CurrentRowIndex = -1 Then Exit Sub
+    v_Form = New frmArtiosChamp(_oBag, _Num_Config)
 
     If p_Dupliquer Then
       v_Mode = eModeSaisie.Duplication
@@ -966,6 +968,7 @@ Public Class frmArtiosConfiguration
     v_Num_Champ = _dv_ListeChamps(gri_ListeChamps.CurrentRowIndex).Row(_oBag.dsConfigArtios.CONFIG_CHAMPS.NUM_ORDERColumn.ColumnName)
     v_Form.Formulaire_Configurer(v_Mode, v_Num_Champ)
     v_Form.ShowDialog()
+    v_Form.Dispose()
 
   End Sub
 
@@ -1555,8 +1558,8 @@ Public Class frmArtiosConfiguration
   ''' leaves p_RepertoireUNC untouched when no mapped drive matches.
   ''' </summary>
   Private Function Chemin_Reseau_Mappe(ByVal p_RepertoireMappe As String, ByRef p_RepertoireUNC As String) As Boolean
-    Dim v_Requete_WMI As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_MappedLogicalDisk")
-    Dim v_Reponses_WMI As System.Management.ManagementObjectCollection = v_Requete_WMI.Get
+    Using v_Requete_WMI As New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_MappedLogicalDisk")
+    Using v_Reponses_WMI As System.Management.ManagementObjectCollection = v_Requete_WMI.Get
     Dim v_Enregistrement As System.Management.ManagementObject
     Dim v_Disque As String = ""
     Dim v_Suffixe As String = ""
@@ -1577,6 +1580,8 @@ Public Class frmArtiosConfiguration
         Return True
       End If
     Next
+    End Using
+    End Using
   End Function
 
 #End Region

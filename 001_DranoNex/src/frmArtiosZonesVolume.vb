@@ -209,9 +209,9 @@ Public Class frmArtiosZonesVolume
 
     Private Sub tre_ZonesVolume_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tre_ZonesVolume.DoubleClick
 
-        ' Only a field node closes the dialog; double-clicking a category root only expands or
-        ' collapses it.
-        If tre_ZonesVolume.SelectedNode.Parent IsNot Nothing Then
+        ' Only a field node closes the dialog; double-clicking a category root, or empty space
+        ' before any node is selected, does not.
+        If tre_ZonesVolume.SelectedNode IsNot Nothing AndAlso tre_ZonesVolume.SelectedNode.Parent IsNot Nothing Then
             _Btn_OK_clic = True
             Me.Close()
         End If

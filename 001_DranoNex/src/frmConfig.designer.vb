@@ -604,7 +604,7 @@ Partial Class frmConfig
         '
         'ts_pop_ListeConfigArtios_Dupliquer
         '
-        Me.ts_pop_ListeConfigArtios_Dupliquer.CheckOnClick = True
+        Me.ts_pop_ListeConfigArtios_Dupliquer.CheckOnClick = False
         Me.ts_pop_ListeConfigArtios_Dupliquer.Name = "ts_pop_ListeConfigArtios_Dupliquer"
         Me.ts_pop_ListeConfigArtios_Dupliquer.Size = New System.Drawing.Size(89, 22)
         Me.ts_pop_ListeConfigArtios_Dupliquer.Text = "xxx"

@@ -74,7 +74,7 @@ Public Class frmConsole
         Dim iImage As Integer
         ' The queue is copied to a list before any item is built. If anything throws, the view is
         ' emptied rather than left half filled.
-        Dim ittr As System.Collections.IEnumerator = _oServeurVMC.Queue_Messages.GetEnumerator()
+        Dim ittr As System.Collections.IEnumerator
         Dim Data As String
         Dim arrMessages As New ArrayList()
 
@@ -88,10 +88,14 @@ Public Class frmConsole
 
             Try
 
+                ' The server's threads add to the queue while it is copied: it is locked meanwhile.
+                SyncLock _oServeurVMC.Queue_Messages
+                ittr = _oServeurVMC.Queue_Messages.GetEnumerator()
                 While ittr.MoveNext()
                     Data = CStr(ittr.Current)
                     arrMessages.Add(Data)
                 End While
+                End SyncLock
 
                 For i = 0 To arrMessages.Count - 1 Step 1
                     itm = New ListViewItem()
@@ -112,9 +116,9 @@ Public Class frmConsole
 
             End Try
 
-            Me.lvw_Messages.ResumeLayout()
-
         End If
+
+        Me.lvw_Messages.ResumeLayout()
 
     End Sub
 
@@ -155,7 +159,7 @@ Public Class frmConsole
             Else
                 ' ">$" marks the server start notice, so the localized start text is appended.
                 If sData.IndexOf(">$") > -1 Then
-                    sData = sData.Replace(">$", " > ") & _oLocal.GetText(Asy.IdRes, "_#0296", "Serveur démarré")
+                    sData = sData.Replace(">$", ">") & _oLocal.GetText(Asy.IdRes, "_#0296", "Serveur démarré")
                 Else
                     sData = sData
                 End If
@@ -189,7 +193,9 @@ Public Class frmConsole
     Private Sub btn_Effacer_Click(sender As Object, e As System.EventArgs) Handles btn_Effacer.Click
 
         ' Clears the server's own queue, not just this view.
-        Me._oServeurVMC.Queue_Messages.Clear()
+        SyncLock Me._oServeurVMC.Queue_Messages
+            Me._oServeurVMC.Queue_Messages.Clear()
+        End SyncLock
         f_Voir_Messages_Serveur()
     End Sub
 

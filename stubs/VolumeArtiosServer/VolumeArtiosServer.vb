@@ -119,8 +119,8 @@ Module VolumeArtiosServer
     End Function
 
     ''' <summary>
-    ''' p_Donnees: modified-configuration flag (1 rereads the environments), the two flags (quote,
-    ''' standard: "00" design, "11" standard from a quote, "10"/"01" standard), the 3-digit
+    ''' p_Donnees: modified-configuration flag (1 rereads the environments), the two flags (standard,
+    ''' quote: "00" design, "10" standard, "11" standard from a quote), the 3-digit
     ''' environment number, then the design name, the standard name, or the quote fields as
     ''' claClientArtios cuts them (quote base at 3, numbers at 11 and 14, quantity length at 41,
     ''' quantity at 43, standard name after it).

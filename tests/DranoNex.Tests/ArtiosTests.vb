@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Net.Sockets
+Imports CalreVo.Controls
 Imports Volume_Artios_Server
 
 ''' <summary>
@@ -69,14 +70,78 @@ Public Class ArtiosTests
                     Threading.Thread.Sleep(100)
                 End Try
             Next
-            Dim lReponses As List(Of String) = Envoyer(lRepertoire, True, "03020020001BOITE01", "03020040design_file_name", "03020040absente")
+            Dim lReponses As List(Of String) = Envoyer(lRepertoire, True, "03020020001BOITE01", "03020040design_file_name", "03020040absente", "0302004099999999999.design_file_name")
             Assert.Equal("0OK_000#" & vbCrLf, lReponses(0))
             Assert.True(File.Exists(Path.Combine(lRepertoire, "xml", "BOITE01.MFG.xml")))
             Assert.Equal("0OK_011BOITE01.MFG#" & vbCrLf, lReponses(1))
             Assert.StartsWith("WARNING_2004 ", lReponses(2))
+            ' A reference number out of range makes the handler fail: the reply says so.
+            Assert.StartsWith("ERROR_604 ", lReponses(3))
         Finally
             lVAS.Kill()
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The environment screen (frmArtiosConfiguration, as Configurer → Artios → Modifier opens it) and
+    ''' the field screen (frmArtiosChamp, as its Nouveau opens it): a saved entry closes with OK.
+    ''' </summary>
+    <Fact>
+    Public Sub Ecrans_Environnement_Et_Champ_Enregistres_Rendent_OK()
+        Dim lRepertoire As String = Preparer_Environnement(Port_Libre())
+        For Each lSous As String In {"std", "xml", "images", "voluedit"}
+            Directory.CreateDirectory(Path.Combine(lRepertoire, lSous))
+        Next
+        Dim lBag As New DranoNex.claBag
+        lBag.UserGlobalSettings.Artios_Config_Directory = lRepertoire
+        Call New claDataConfigArtios(lRepertoire).Load(lBag.dsConfigArtios)
+
+        ' A message box shown by a screen is counted and closed.
+        Dim lMessages As Integer = 0
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    For Each lMessage As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
+                                        lMessages += 1
+                                        lMessage.Close()
+                                    Next
+                                End Sub
+        lTimer.Start()
+        Using lForm As New DranoNex.frmArtiosConfiguration(lBag)
+            lForm.Formulaire_Configurer(DranoNex.eModeSaisie.Modification, 1)
+            lForm.Show()
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_Volume_Hostname").BoxText = "volsrv"
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_Id_base").BoxText = "orcl"
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_Id_societe").BoxText = "AB"
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_RepertoireSTD").BoxText = Path.Combine(lRepertoire, "std")
+            ConfigTests.f_Ctl(Of VSCheckBox)(lForm, "chk_VoluEdit").Checked = True
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_VoluEdit_Repertoire").BoxText = Path.Combine(lRepertoire, "voluedit")
+            Dim lLargeur As VSTextBox = ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_VoluEdit_Width")
+            Dim lOK As Button = ConfigTests.f_Ctl(Of Button)(lForm, "btn_OK")
+            ' An empty width is refused with its message; the screen stays.
+            lLargeur.BoxText = ""
+            lOK.PerformClick()
+            Assert.Equal(1, lMessages)
+            Assert.True(lForm.Visible)
+            lLargeur.BoxText = "300"
+            lOK.PerformClick()
+            Assert.Equal(1, lMessages)
+            Assert.False(lForm.Visible)
+            Assert.Equal(DialogResult.OK, lForm.DialogResult)
+        End Using
+
+        Using lChamp As New DranoNex.frmArtiosChamp(lBag, 1)
+            lChamp.Formulaire_Configurer(DranoNex.eModeSaisie.Creation, -1)
+            lChamp.Show()
+            ConfigTests.f_Ctl(Of VSTextBox)(lChamp, "txt_Nom_Champ").BoxText = "Pose"
+            ConfigTests.f_Ctl(Of CheckBox)(lChamp, "chk_For_Layout").Checked = True
+            ConfigTests.f_Ctl(Of RadioButton)(lChamp, "rad_Code_Artios").PerformClick()
+            ConfigTests.f_Ctl(Of VSTextBox)(lChamp, "txt_Code_Artios").BoxText = "nb_up"
+            ConfigTests.f_Ctl(Of Button)(lChamp, "btn_OK").PerformClick()
+            Assert.Equal(DialogResult.OK, lChamp.DialogResult)
+        End Using
+        lTimer.Dispose()
+        Assert.Equal(1, lMessages)
+        Assert.Equal(1, lBag.dsConfigArtios.CONFIG_CHAMPS.Rows.Count)
     End Sub
 
     <Fact>

@@ -39,7 +39,7 @@ Public Class ConfigTests
         Return w_Form
     End Function
 
-    Private Shared Function f_Ctl(Of T As Control)(ByVal p_Form As Form, ByVal p_Nom As String) As T
+    Friend Shared Function f_Ctl(Of T As Control)(ByVal p_Form As Form, ByVal p_Nom As String) As T
         Return DirectCast(p_Form.Controls.Find(p_Nom, True)(0), T)
     End Function
 

@@ -47,18 +47,35 @@ Public Class ObservateurTests
         Dim w_Bag As claBag = f_Bag("PDF")
         w_Bag.UserGlobalSettings.Observateur_PDFReader_Path = w_Lecteur
         Dim w_Observateur As New claObservateur(w_Bag)
+        Dim w_Erreurs As New List(Of String)
+        AddHandler w_Observateur.SendMessage, Sub(s As Object, ByRef e As VMCMessageEventArgs)
+                                                  If e.Niveau = "?" Then SyncLock w_Erreurs : w_Erreurs.Add(e.Message) : End SyncLock
+                                              End Sub
         w_Observateur.Demarrer_Surveillance()
         Try
+            ' Two files arriving together are each printed.
             Dim w_Fichier As String = Path.Combine(_Repertoire, "a.pdf")
+            Dim w_Second As String = Path.Combine(_Repertoire, "c.pdf")
             File.WriteAllText(w_Fichier, "%PDF-1.4")
+            File.WriteAllText(w_Second, "%PDF-1.4")
             File.WriteAllText(Path.Combine(_Repertoire, "b.txt"), "hors masque")
             Dim w_Limite As Date = Now.AddSeconds(20)
-            While Not File.Exists(w_Trace) AndAlso Now < w_Limite
+            While Not (File.Exists(w_Trace) AndAlso File.ReadAllLines(w_Trace).Length >= 2) AndAlso Now < w_Limite
                 Thread.Sleep(200)
             End While
-            ' Time for a second, unwanted run to show.
+            ' Time for a further, unwanted run to show.
             Thread.Sleep(3000)
-            Assert.Equal({"/t|" & w_Fichier & "|PDF"}, File.ReadAllLines(w_Trace))
+            Assert.Equal({"/t|" & w_Fichier & "|PDF", "/t|" & w_Second & "|PDF"}, File.ReadAllLines(w_Trace).OrderBy(Function(l) l))
+
+            ' A reader that cannot be started is reported.
+            w_Bag.UserGlobalSettings.Observateur_PDFReader_Path = Path.Combine(_Racine, "absent.sh")
+            Dim w_Troisieme As String = Path.Combine(_Repertoire, "d.pdf")
+            File.WriteAllText(w_Troisieme, "%PDF-1.4")
+            w_Limite = Now.AddSeconds(20)
+            While w_Erreurs.Count = 0 AndAlso Now < w_Limite
+                Thread.Sleep(200)
+            End While
+            Assert.StartsWith("[Observateur] Erreur au lancement de l'impression du fichier : " & w_Troisieme, Assert.Single(w_Erreurs))
         Finally
             w_Observateur.Arreter_Surveillance()
         End Try

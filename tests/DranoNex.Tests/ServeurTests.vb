@@ -30,12 +30,20 @@ Public Class ServeurTests
 
     <Fact>
     Public Sub Requetes_En_Erreur()
-        Dim lReponses As List(Of String) = Interroger(New DranoNex.claBag, "0302", "09020000", "03070000", "03020555")
+        Dim lReponses As List(Of String) = Interroger(New DranoNex.claBag, "0302", "09020000", "03070000", "03020555", "03020201")
         Assert.StartsWith("ERROR_616 ", lReponses(0))
         Assert.StartsWith("ERROR_601 ", lReponses(1))
         Assert.StartsWith("ERROR_602 ", lReponses(2))
         Assert.StartsWith("ERROR_603 ", lReponses(3))
         Assert.EndsWith("#" & vbCrLf, lReponses(3))
+        ' An unknown code of the interface range (200-299)
+        Assert.StartsWith("ERROR_603 ", lReponses(4))
+    End Sub
+
+    <Fact>
+    Public Sub Traitement_Differe_En_Echec_Laisse_Le_Serveur_Ouvert()
+        ' Without the main window the deferred close (999) fails after its reply; the server goes on.
+        Assert.Equal({"0OK_000#" & vbCrLf, "0OK_000#" & vbCrLf}, Interroger(New DranoNex.claBag, "03020999", "03020000"))
     End Sub
 
     <Fact>

@@ -39,7 +39,8 @@ Public Class SyncTests
             Dim lBag As New DranoNex.claBag
             With lBag.UserGlobalSettings
                 .Genero_Update = True
-                .Genero_Source_Directory = lSource
+                ' A source folder given with its final separator
+                .Genero_Source_Directory = lSource & Path.DirectorySeparatorChar
                 .Genero_Destination_Directory = lCible
                 .VoluEdit_Update = True
                 .VoluEdit_Update_Directory = lSourceVoluEdit

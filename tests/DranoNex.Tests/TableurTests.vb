@@ -56,6 +56,20 @@ Public Class TableurTests
     End Sub
 
     <Fact>
+    Public Sub Export_OpenXML_Format_Par_Cellule_Texte()
+        ' Formats given with each data cell (mode "D"): "0012" under the text format S stays text.
+        Dim lRepertoire As String = Repertoire_Vide("DranoNex.Tests.OpenXML.D")
+        Dim lReponses As List(Of String) = Envoyer(DranoNex.eLogiciel.Excel, lRepertoire, "03020100NEW", "0302010210D0C",
+                                                   "03020115D00004Code01TN00", "03020130DET04001201S", "03020195XLSX04code", "03020101QUIT")
+        Assert.All(lReponses, Sub(r) Assert.Equal("0OK_000#" & vbCrLf, r))
+        Using lClasseur As New XLWorkbook(Path.Combine(lRepertoire, "code.xlsx"))
+            Dim lCellule As IXLCell = lClasseur.Worksheet("Export").Cell("B4")
+            Assert.Equal(XLDataType.Text, lCellule.DataType)
+            Assert.Equal("0012", lCellule.GetString())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Export_Excel_Stand_In()
         Dim lFichier As String = Path.Combine(Path.GetTempPath(), "ExcelStandIn", "Classeur1.txt")
         If File.Exists(lFichier) Then File.Delete(lFichier)
