@@ -423,14 +423,14 @@ Public Class claServeurVMC
             ' The port is read back after the start, so it is the value computed by
             ' Set_Numero_Port_TSE or Set_Numero_Port_TSE_From_SESSIONNAME rather than the
             ' configured one.
-            _Numero_Port = CInt(_oServeurTCP.Numero_Port)
+            _Numero_Port = _oServeurTCP.Numero_Port
             strMessage = _oLocal.GetText(Asy.IdRes, "_#0324", "Serveur ouvert - port : %1", CStr(_Numero_Port))
             Console_Ecrire_Info(strMessage)
         Catch ex
             _Serveur_Ouvert = False
             ' The port is read even when the start fails, so that the error message can name
             ' it.
-            _Numero_Port = CInt(_oServeurTCP.Numero_Port)
+            _Numero_Port = _oServeurTCP.Numero_Port
             strMessage = _oLocal.GetText(Asy.IdRes, "_#0393", "ERREUR à l'ouverture du serveur - port : %1", CStr(_Numero_Port))
             Console_Ecrire_Erreur(strMessage)
             _oBag.Journal.AjouterInfo(ex.Message)  ' Sinon le message est coupé dans la console
