@@ -848,14 +848,14 @@ Public Class claProtocoleServeurVMC
 
   Public Sub Traitement_Differe_Fermeture_VMC(ByRef p_Dialogue As claDialogue)
 
-    Dim bPresenceGDC As Boolean = False
+    Dim bAbsenceGDC As Boolean = False
     Dim iTentative As Integer = 1
 
     ' Checks up to 10 times, 1.5 s apart, about 15 s at most. The loop stops at the first check
     ' that finds no matching process.
     While iTentative <= 10
       If Not Presence_Genero_Desktop_Client() Then
-        bPresenceGDC = True
+        bAbsenceGDC = True
         Exit While
       End If
       Threading.Thread.Sleep(1500)
@@ -864,7 +864,7 @@ Public Class claProtocoleServeurVMC
 
     ' The close goes ahead only when a check found no matching process. Otherwise VMC stays open
     ' and a warning is logged.
-    If bPresenceGDC Then
+    If bAbsenceGDC Then
       _oServeurVMC.Console_Ecrire_Info("Fermeture de VMC demandée par l'application cliente")
       ' The flag is set before Close, so it is already in place while the form closes.
       _oBag.frmMain.Arret_GDC_TSE = True
