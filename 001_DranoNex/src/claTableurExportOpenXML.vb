@@ -226,11 +226,9 @@ Public Class claTableurExportOpenXML
                 rng.Style.Font.Bold = entete.CellStyle.FontBold
                 rng.Style.Font.Italic = entete.CellStyle.FontItalic
 
-                Dim c As Color
-                c = entete.CellStyle.BackColor
                 ' The whole data column is only filled when its colour differs from the default
                 ' cell background.
-                If c.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then
+                If entete.CellStyle.BackColor.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then
                     rng.Style.Fill.SetBackgroundColor(XLColor.FromColor(entete.CellStyle.BackColor))
                     rng.Style.Font.FontColor = XLColor.FromColor(entete.CellStyle.FontColor)
                 End If
@@ -278,11 +276,9 @@ Public Class claTableurExportOpenXML
                 strRange = ExcelTools.GetRangeText(_Gen_Lig, _Prem_col_tableau, _Gen_Lig, _Dern_col_tableau)
                 rng = _WorkSheet.Range(strRange)
 
-                Dim c As Color
-                c = entete.CellStyle.BackColor
                 ' Row fills are set after the column fills, so a coloured row overrides the column
                 ' colour on its cells.
-                If c.ToArgb() <> _oDoc.CouleurDefaut_FondCellule_Argb Then
+                If entete.CellStyle.BackColor.ToArgb() <> _oDoc.CouleurDefaut_FondCellule_Argb Then
                     rng.Style.Fill.SetBackgroundColor(XLColor.FromColor(entete.CellStyle.BackColor))
                     rng.Style.Font.FontColor = XLColor.FromColor(entete.CellStyle.FontColor)
                 End If
@@ -401,9 +397,7 @@ Public Class claTableurExportOpenXML
                         rng.Style.Font.Italic = ld.CellStyle.FontItalic
                     End If
 
-                    Dim c As Color
-                    c = ld.CellStyle.BackColor
-                    If c.ToArgb() <> _oDoc.CouleurDefaut_FondCellule_Argb Then
+                    If ld.CellStyle.BackColor.ToArgb() <> _oDoc.CouleurDefaut_FondCellule_Argb Then
                         rng.Style.Fill.SetBackgroundColor(XLColor.FromColor(ld.CellStyle.BackColor))
                         rng.Style.Font.FontColor = XLColor.FromColor(ld.CellStyle.FontColor)
                     End If
@@ -493,16 +487,13 @@ Public Class claTableurExportOpenXML
                         ' Colour is only applied to cells within the column-header count. Cells
                         ' past the last header keep the row or column style.
                         If Me._Gen_IdxCol < _oDoc.Tab_Entetes_Colonnes.Count Then
-                            Dim c As Color
-                            c = cellStyle.BackColor
                             ' Default colours are skipped, so they do not overwrite the column or
                             ' row fill set earlier.
-                            If c.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then
+                            If cellStyle.BackColor.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then
                                 rngCell.Style.Fill.SetBackgroundColor(XLColor.FromColor(cellStyle.BackColor))
                             End If
 
-                            c = cellStyle.FontColor
-                            If c.ToArgb <> _oDoc.CouleurDefaut_TexteCellule_Argb Then
+                            If cellStyle.FontColor.ToArgb <> _oDoc.CouleurDefaut_TexteCellule_Argb Then
                                 rngCell.Style.Font.FontColor = XLColor.FromColor(cellStyle.FontColor)
                             End If
                         End If
