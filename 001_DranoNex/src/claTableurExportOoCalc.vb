@@ -822,9 +822,9 @@ Public Class claTableurExportOoCalc
         Dim _Resultat As String = ""
         Dim _code_format As String = ""
         Dim _format As String = ""
-        Dim _syntaxe_deces As String = ""
-        Dim _nb_deces As Integer = 0
-        Dim _suffixe_ooc_deces As String = ""
+        Dim _syntaxe_decimales As String = ""
+        Dim _nb_decimales As Integer = 0
+        Dim _suffixe_ooc_devise As String = ""
 
         ' An empty code gives an empty format string, which is the standard format.
         If p_CodeVMC.Length = 0 Then Return _Resultat
@@ -840,14 +840,14 @@ Public Class claTableurExportOoCalc
             Case "N"    ' Nombre
 
                 ' Val gives 0 for a non-numeric suffix, and then no decimals are shown.
-                If _format.Length > 0 Then _nb_deces = CInt(Val(_format))
-                If _nb_deces > 0 Then _syntaxe_deces = _PointDecimal & StrDup(_nb_deces, "0")
+                If _format.Length > 0 Then _nb_decimales = CInt(Val(_format))
+                If _nb_decimales > 0 Then _syntaxe_decimales = _PointDecimal & StrDup(_nb_decimales, "0")
 
                 ' Three sections: positive, negative in red, zero. Example with en-US separators:
                 ' "N2" gives "#,##0.00;[RED]-#,##0.00;0.00".
-                _Resultat = "#" & _SepMilliers & "##0" & _syntaxe_deces & ";"
+                _Resultat = "#" & _SepMilliers & "##0" & _syntaxe_decimales & ";"
                 _Resultat &= "[" & _FormatCouleurNegatif & "]"
-                _Resultat &= "-#" & _SepMilliers & "##0" & _syntaxe_deces & ";" & "0" & _syntaxe_deces
+                _Resultat &= "-#" & _SepMilliers & "##0" & _syntaxe_decimales & ";" & "0" & _syntaxe_decimales
 
             ' The single character after M is the decimal count, and the rest is the currency code
             ' placed in [$...]. A backslash-escaped space comes before the currency. Examples: "M"
@@ -856,32 +856,32 @@ Public Class claTableurExportOoCalc
             Case "M"    ' Monnaie
                 ' Devise par defaut en Euro et 2 décimales
                 If _format.Length > 1 Then
-                    _nb_deces = CInt(Val(_format.Substring(0, 1)))
-                    _suffixe_ooc_deces = "\ [$" & _format.Substring(1) & "]"
+                    _nb_decimales = CInt(Val(_format.Substring(0, 1)))
+                    _suffixe_ooc_devise = "\ [$" & _format.Substring(1) & "]"
                 ElseIf _format.Length = 1 Then
-                    _nb_deces = CInt(Val(_format))
-                    _suffixe_ooc_deces = "\ [$€]"
+                    _nb_decimales = CInt(Val(_format))
+                    _suffixe_ooc_devise = "\ [$€]"
                 Else
-                    _nb_deces = 2
-                    _suffixe_ooc_deces = "\ [$€]"
+                    _nb_decimales = 2
+                    _suffixe_ooc_devise = "\ [$€]"
                 End If
-                If _nb_deces > 0 Then _syntaxe_deces = _PointDecimal & StrDup(_nb_deces, "0")
+                If _nb_decimales > 0 Then _syntaxe_decimales = _PointDecimal & StrDup(_nb_decimales, "0")
 
 
-                _Resultat = "#" & _SepMilliers & "##0" & _syntaxe_deces & _suffixe_ooc_deces & ";"
+                _Resultat = "#" & _SepMilliers & "##0" & _syntaxe_decimales & _suffixe_ooc_devise & ";"
                 _Resultat &= "[" & _FormatCouleurNegatif & "]"
-                _Resultat &= "-#" & _SepMilliers & "##0" & _syntaxe_deces & _suffixe_ooc_deces & ";0" & _syntaxe_deces & _suffixe_ooc_deces
+                _Resultat &= "-#" & _SepMilliers & "##0" & _syntaxe_decimales & _suffixe_ooc_devise & ";0" & _syntaxe_decimales & _suffixe_ooc_devise
 
 
             Case "P"    ' Pourcentage
-                If _format.Length > 0 Then _nb_deces = CInt(Val(_format))
-                If _nb_deces > 0 Then _syntaxe_deces = _PointDecimal & StrDup(_nb_deces, "0")
+                If _format.Length > 0 Then _nb_decimales = CInt(Val(_format))
+                If _nb_decimales > 0 Then _syntaxe_decimales = _PointDecimal & StrDup(_nb_decimales, "0")
 
 
                 ' Example with en-US separators: "P1" gives "0.0%;[RED]-0.0%;0.0%".
-                _Resultat = "0" & _syntaxe_deces & "%;"
+                _Resultat = "0" & _syntaxe_decimales & "%;"
                 _Resultat &= "[" & _FormatCouleurNegatif & "]"
-                _Resultat &= "-0" & _syntaxe_deces & "%;0" & _syntaxe_deces & "%"
+                _Resultat &= "-0" & _syntaxe_decimales & "%;0" & _syntaxe_decimales & "%"
 
             Case "D"    ' Date
                 ' Each letter d, m and y in the pattern is replaced with the user's setting unless
