@@ -46,14 +46,14 @@ Public Class claTableurExportOoCalc
     Public Function f_OoCalc_Demarrer(ByRef p_Dialogue As claDialogue) As Boolean
         Dim message_erreur As String = ""
         Dim oo_arguments() As Object = Nothing
-        Dim limite_colonnes_osbl As Integer = 256
+        Dim limite_colonnes As Integer = 256
 
         _flag_Demarrage_Provoque = False
         _flag_Ouvrir_OpenOffice = False
 
         ' The column limit is checked before the application starts, so a rejected export has
         ' nothing to close.
-        If _oDoc.Tab_Entetes_Colonnes.Count > limite_colonnes_osbl Then
+        If _oDoc.Tab_Entetes_Colonnes.Count > limite_colonnes Then
             message_erreur = _oLocal.GetText(Asy.IdRes, "_#0382", "Erreur Export OpenOffice : Le nombre maximal de colonnes est dépassé", New String() {})
             p_Dialogue.Reponse_Serveur = "ERROR_3005 (" & message_erreur & ")"
             p_Dialogue.Message_Console = "[3005] " & message_erreur
@@ -177,11 +177,11 @@ Public Class claTableurExportOoCalc
         Dim Valeur_Cellule_Date As Date
         Dim Cellule_Excel As Object
         Dim Objet_Cellules As Object
-        Dim Formule_Excel As Object
+        Dim Cellule_Libelle As Object
 
         Dim Format_id_String As Integer = -1
 
-        Dim ExcelZeDonnees As String
+        Dim Adresse_Plage As String
         Dim Gen_Donnees_CodeLigne As String
         Dim Cellule_fusionnee As Boolean
 
@@ -198,7 +198,7 @@ Public Class claTableurExportOoCalc
             ooBorderTop = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
             ooBorderInner = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
 
-            Dim Json_ligne As claTableurLigne
+            Dim Ligne_Donnees As claTableurLigne
             Dim LigneModele As claTableurLigne
             Dim Style_Cellule As claTableurStyle
 
@@ -282,9 +282,9 @@ Public Class claTableurExportOoCalc
 
             ' Bordures des entêtes de colonnes
             If _oDoc.Tab_Entetes_Colonnes.Count > 1 Then
-                ExcelZeDonnees = OoCalcTools.GetRangeText(_Prem_lig_entete_colonne, _Prem_col_tableau, _Prem_lig_tableau - 1, _Dern_col_tableau)
+                Adresse_Plage = OoCalcTools.GetRangeText(_Prem_lig_entete_colonne, _Prem_col_tableau, _Prem_lig_tableau - 1, _Dern_col_tableau)
 
-                Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
 
                 If _oDoc.Option_Traits_Interieurs_Entetes = "1" Then
                     Objet_Cellules.TableBorder = ooTableBorderEntete
@@ -296,13 +296,13 @@ Public Class claTableurExportOoCalc
             ' Bordures des entêtes de lignes
             If _Prem_col_tableau > _Prem_col_entete_ligne Then
 
-                ExcelZeDonnees = OoCalcTools.GetRangeText(
+                Adresse_Plage = OoCalcTools.GetRangeText(
                                         _Prem_lig_tableau,
                                         _Prem_col_entete_ligne,
                                         _Dern_lig_tableau,
                                         _Prem_col_tableau - 1)
 
-                Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
                 If _oDoc.Option_Traits_Interieurs_Entetes = "1" Then
                     Objet_Cellules.TableBorder = ooTableBorderEntete
                 Else
@@ -311,10 +311,10 @@ Public Class claTableurExportOoCalc
             End If
 
             ' Définition de la zone globale où l'on va poser les bordures horizontales et verticales (type "cadrillage" d'une feuille)
-            ExcelZeDonnees = OoCalcTools.GetRangeText(
+            Adresse_Plage = OoCalcTools.GetRangeText(
                                     _Prem_lig_tableau, _Prem_col_tableau,
                                     _Dern_lig_tableau, _Dern_col_tableau)
-            Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+            Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
             ' The data area gets the full grid: outer edges plus inner horizontal and vertical
             ' lines.
             Objet_Cellules.TableBorder = ooTableBorderEntete
@@ -365,11 +365,11 @@ Public Class claTableurExportOoCalc
                 ' Style de la colonne de données, dont on applique le style à toute la colonne!
                 _Phase_Tableur = "Column Format"
 
-                ExcelZeDonnees = OoCalcTools.GetRangeText(_Prem_lig_tableau, _Gen_Col,
+                Adresse_Plage = OoCalcTools.GetRangeText(_Prem_lig_tableau, _Gen_Col,
                                                           _Dern_lig_tableau, _Gen_Col
                                           )
 
-                Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
 
                 With Objet_Cellules
                     claCol.CellStyle.DataType = f_Convertir_DataType(claCol.CellStyle.FormatVMC)
@@ -424,11 +424,11 @@ Public Class claTableurExportOoCalc
                 ' Style de la ligne de données, appliqué à toute la ligne
                 _Phase_Tableur = "Row Format"
 
-                ExcelZeDonnees = ExcelTools.GetRangeText(_Gen_Lig, _Prem_col_tableau,
+                Adresse_Plage = ExcelTools.GetRangeText(_Gen_Lig, _Prem_col_tableau,
                                                          _Gen_Lig, _Dern_col_tableau
                                           )
 
-                Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
 
                 With Objet_Cellules
                     If claLig.CellStyle.BackColor.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then .CellBackColor = OoCalcTools.Color_to_Integer(claLig.CellStyle.BackColor)
@@ -454,7 +454,7 @@ Public Class claTableurExportOoCalc
                 _Gen_Tab_Donnees_Ligne.Clear()
 
                 Cellule_fusionnee = False
-                Formule_Excel = Nothing
+                Cellule_Libelle = Nothing
 
                 ' ==============   DEBUT DU TRAITEMENT D'UNE LIGNE DE DONNEES ================
 
@@ -470,7 +470,7 @@ Public Class claTableurExportOoCalc
                     Case "DET"
                         ' Ligne DETAIL
 
-                        Json_ligne = LigneModele
+                        Ligne_Donnees = LigneModele
 
 
                         '  Lignes Donnees
@@ -482,22 +482,22 @@ Public Class claTableurExportOoCalc
                         ' With _Gen_Col = _Prem_col_tableau - 1 and _Gen_IdxCol = -1 from the top
                         ' of the loop, the first value goes to _Prem_col_tableau with column index
                         ' 0. Detail lines have no label cell.
-                        ExcelZeDonnees = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_tableau, _Gen_Lig, _Dern_col_tableau)
-                        Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                        Adresse_Plage = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_tableau, _Gen_Lig, _Dern_col_tableau)
+                        Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
 
                     Case "TOT"
                         ' Ligne TOTAL
-                        Json_ligne = _oDoc.Dic_Lignes(Gen_Donnees_CodeLigne)
+                        Ligne_Donnees = _oDoc.Dic_Lignes(Gen_Donnees_CodeLigne)
 
                         ' Lignes TOTAL
                         ' -------------
-                        ExcelZeDonnees = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne,
+                        Adresse_Plage = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne,
                                                               _Gen_Lig, _Prem_col_tableau - 1
                                                   )
-                        Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                        Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
                         Objet_Cellules.Merge(True)
                         ' Le fusionner est vital! A ce stade de la conception de _oExcelFeuille, on ne s'explique pas trop pourquoi
-                        Formule_Excel = _ooSheet.GetCellByPosition(_Prem_col_entete_ligne - 1, _Gen_Lig - 1)
+                        Cellule_Libelle = _ooSheet.GetCellByPosition(_Prem_col_entete_ligne - 1, _Gen_Lig - 1)
                         ' _Gen_Col starts at _Prem_col_tableau - 2 and _Gen_IdxCol at -2, so the
                         ' first value is the label, written to the merged cell. The second value
                         ' lands in _Prem_col_tableau with column index 0. Example: with
@@ -511,25 +511,25 @@ Public Class claTableurExportOoCalc
                         ' on ajoute un pas de décalage
                         _Gen_IdxCol = -2
 
-                        ExcelZeDonnees = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne,
+                        Adresse_Plage = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne,
                             _Gen_Lig, _Dern_col_tableau
                         )
 
-                        Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                        Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
                         ' ======= FIN SECTION de traitement des lignes TOTAL ======
 
                     Case Else
                         ' Cas des lignes dites RUPTURE (appelé défaut, ou else)
 
-                        Json_ligne = _oDoc.Dic_Lignes(Gen_Donnees_CodeLigne)
+                        Ligne_Donnees = _oDoc.Dic_Lignes(Gen_Donnees_CodeLigne)
 
                         ' Lignes "RUP...." remplissant les colonnes sur plusieurs colonnes
                         ' -------------------------------------------
                         ' on fusionne les cellules sur le Niveau de la ligne de rupture (level), jusqu'aux colonnes de données
-                        ExcelZeDonnees = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne + Json_ligne.Level - 1,
+                        Adresse_Plage = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne + Ligne_Donnees.Level - 1,
                             _Gen_Lig, _Prem_col_tableau - 1
                         )
-                        Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                        Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
                         ' The label goes in the top-left cell of this merge, at zero-based column
                         ' _Prem_col_entete_ligne + Level - 2. Example: _Prem_col_entete_ligne = 1,
                         ' Level = 2 and _Prem_col_tableau = 4 merge columns 2 to 3, and the label
@@ -537,12 +537,12 @@ Public Class claTableurExportOoCalc
                         Objet_Cellules.Merge(True)
 
                         ' Le fusionner est vital! A ce stade de la conception de _oExcelFeuille, on ne s'explique pas trop pourquoi
-                        Formule_Excel = _ooSheet.GetCellByPosition(_Prem_col_entete_ligne + Json_ligne.Level - 2, _Gen_Lig - 1)
+                        Cellule_Libelle = _ooSheet.GetCellByPosition(_Prem_col_entete_ligne + Ligne_Donnees.Level - 2, _Gen_Lig - 1)
                         Cellule_fusionnee = True
 
                         ' Dans le cas d'une indentation (niveau de ligne > 1), on maquette la ligne
-                        If Json_ligne.Level > 1 Then
-                            Formule_Excel.LeftBorder = ooBorderTop
+                        If Ligne_Donnees.Level > 1 Then
+                            Cellule_Libelle.LeftBorder = ooBorderTop
                         End If
 
 
@@ -552,10 +552,10 @@ Public Class claTableurExportOoCalc
                         ' on ajoute un pas de décalage
                         _Gen_IdxCol = -2
 
-                        ExcelZeDonnees = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne + Json_ligne.Level - 1,
+                        Adresse_Plage = OoCalcTools.GetRangeText(_Gen_Lig, _Prem_col_entete_ligne + Ligne_Donnees.Level - 1,
                             _Gen_Lig, _Dern_col_tableau
                         )
-                        Objet_Cellules = _ooSheet.getCellRangeByName(ExcelZeDonnees)
+                        Objet_Cellules = _ooSheet.getCellRangeByName(Adresse_Plage)
                         ' ======= FIN traitement des lignes de rupture ("RUP") ======
 
                 End Select
@@ -568,16 +568,16 @@ Public Class claTableurExportOoCalc
                     ' then keep only the column styles. TOT and break codes are looked up without
                     ' ContainsKey, so a missing code throws and ends the export through the outer
                     ' Catch.
-                    If Json_ligne IsNot Nothing Then
-                        If Json_ligne.FontStyleChanged Then
+                    If Ligne_Donnees IsNot Nothing Then
+                        If Ligne_Donnees.FontStyleChanged Then
                             ' Font changes apply only when the line model marks them as changed.
                             ' They can only turn bold or italic on, never off.
-                            If Json_ligne.CellStyle.FontBold Then .CharWeight = 150
-                            If Json_ligne.CellStyle.FontItalic Then .CharPosture = 2
+                            If Ligne_Donnees.CellStyle.FontBold Then .CharWeight = 150
+                            If Ligne_Donnees.CellStyle.FontItalic Then .CharPosture = 2
                         End If
 
                         ' Uniquement si la couleur de fond de ligne est autre que celle par defaut
-                        If Json_ligne.CellStyle.BackColor.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then .CellBackColor = OoCalcTools.Color_to_Integer(Json_ligne.CellStyle.BackColor)
+                        If Ligne_Donnees.CellStyle.BackColor.ToArgb <> _oDoc.CouleurDefaut_FondCellule_Argb Then .CellBackColor = OoCalcTools.Color_to_Integer(Ligne_Donnees.CellStyle.BackColor)
 
                     End If
                 End With
@@ -597,7 +597,7 @@ Public Class claTableurExportOoCalc
                         ' Keeps the application alive in f_Fin_Export. f_OoCalc_Terminer is not
                         ' reached, so the partly built document stays loaded and still hidden.
                         _flag_Ouvrir_OpenOffice = True
-                        Objet_Cellules = Nothing : Formule_Excel = Nothing
+                        Objet_Cellules = Nothing : Cellule_Libelle = Nothing
                         Return False
                     End If
 
@@ -605,13 +605,13 @@ Public Class claTableurExportOoCalc
                     If Style_Cellule Is Nothing Then
                         f_Message_Export_Demande_Incomplete(p_Dialogue)
                         _flag_Ouvrir_OpenOffice = True
-                        Objet_Cellules = Nothing : Formule_Excel = Nothing
+                        Objet_Cellules = Nothing : Cellule_Libelle = Nothing
                         Return False
                     End If
 
                     If Cellule_fusionnee Then
                         ' Exporter le libellé d'une fusion de colonnes (c'est aussi valable pour une ligne de rupture)
-                        Formule_Excel.String = _Gen_Donnees_Cellule
+                        Cellule_Libelle.String = _Gen_Donnees_Cellule
 
                         'ajout à la liste : mais pas de colonne ajoutée a la dataTable
                         _Gen_Tab_Donnees_Ligne.Add(_Gen_Donnees_Cellule)
@@ -631,7 +631,7 @@ Public Class claTableurExportOoCalc
                             If _Gen_IdxCol >= _oDoc.Tab_Entetes_Colonnes.Count Then
                                 f_Message_Export_Trop_Colonnes(p_Dialogue)
                                 _flag_Ouvrir_OpenOffice = True
-                                Objet_Cellules = Nothing : Formule_Excel = Nothing
+                                Objet_Cellules = Nothing : Cellule_Libelle = Nothing
                                 Return False
                             End If
 
@@ -756,13 +756,13 @@ Public Class claTableurExportOoCalc
             ' ------- Génération des titres en dehors  ---------------
             f_Generer_Titres(_Prem_col_entete_ligne, Format_id_String)
 
-            Objet_Cellules = Nothing : Cellule_Excel = Nothing : Formule_Excel = Nothing
+            Objet_Cellules = Nothing : Cellule_Excel = Nothing : Cellule_Libelle = Nothing
 
 
         Catch ex As Exception
             f_Message_Export_Exception(p_Dialogue, ex)
             _flag_Ouvrir_OpenOffice = True
-            Objet_Cellules = Nothing : Cellule_Excel = Nothing : Formule_Excel = Nothing
+            Objet_Cellules = Nothing : Cellule_Excel = Nothing : Cellule_Libelle = Nothing
             Return False
         End Try
 
