@@ -185,8 +185,8 @@ Public Class claTableurExportOoCalc
         Dim Gen_Donnees_CodeLigne As String
         Dim Cellule_fusionnee As Boolean
 
-        Dim ooBorderTop As Object = Nothing
-        Dim ooBorderInner As Object = Nothing
+        Dim ooBorderThin As Object = Nothing
+        Dim ooBorderThick As Object = Nothing
         Dim ooTableBorderEntete As Object = Nothing
         Dim ooTableBorderDonnees As Object = Nothing
         Dim ooTableBorderEntete_Massif As Object = Nothing
@@ -195,8 +195,8 @@ Public Class claTableurExportOoCalc
 
         Try
             ' Définition des parties horizontales (de la ligne masquée)
-            ooBorderTop = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
-            ooBorderInner = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
+            ooBorderThin = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
+            ooBorderThick = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.BorderLine")
 
             Dim Ligne_Donnees As claTableurLigne
             Dim LigneModele As claTableurLigne
@@ -204,14 +204,14 @@ Public Class claTableurExportOoCalc
 
             ' Widths are in hundredths of a millimetre and colour 0 is black. The 0.4 mm line is
             ' used for inner lines and the 0.6 mm line for outer edges.
-            With ooBorderTop
+            With ooBorderThin
                 .Color = 0
                 .InnerLineWidth = 0
                 .OuterLineWidth = 40
                 .LineDistance = 0
             End With
 
-            With ooBorderInner
+            With ooBorderThick
                 .Color = 0
                 .InnerLineWidth = 0
                 .OuterLineWidth = 60
@@ -221,17 +221,17 @@ Public Class claTableurExportOoCalc
             ' Définition des parties horizontales (des entêtes)
             ooTableBorderEntete = _ooServiceManager.Bridge_GetStruct("com.sun.star.table.TableBorder")
             With ooTableBorderEntete
-                .TopLine = ooBorderInner
+                .TopLine = ooBorderThick
                 .IsTopLineValid = True
-                .BottomLine = ooBorderInner
+                .BottomLine = ooBorderThick
                 .IsBottomLineValid = True
-                .LeftLine = ooBorderInner
+                .LeftLine = ooBorderThick
                 .IsLeftLineValid = True
-                .RightLine = ooBorderInner
+                .RightLine = ooBorderThick
                 .IsRightLineValid = True
-                .HorizontalLine = ooBorderTop
+                .HorizontalLine = ooBorderThin
                 .IsHorizontalLineValid = True
-                .VerticalLine = ooBorderTop
+                .VerticalLine = ooBorderThin
                 .IsVerticalLineValid = True
             End With
 
@@ -240,15 +240,15 @@ Public Class claTableurExportOoCalc
             ' VerticalLine is not set here, so these cells get outer edges and horizontal
             ' separators only.
             With ooTableBorderDonnees
-                .TopLine = ooBorderInner
+                .TopLine = ooBorderThick
                 .IsTopLineValid = True
-                .BottomLine = ooBorderInner
+                .BottomLine = ooBorderThick
                 .IsBottomLineValid = True
-                .LeftLine = ooBorderInner
+                .LeftLine = ooBorderThick
                 .IsLeftLineValid = True
-                .RightLine = ooBorderInner
+                .RightLine = ooBorderThick
                 .IsRightLineValid = True
-                .HorizontalLine = ooBorderTop
+                .HorizontalLine = ooBorderThin
                 .IsHorizontalLineValid = True
             End With
 
@@ -257,15 +257,15 @@ Public Class claTableurExportOoCalc
             ' No HorizontalLine here. Verticals use the thicker 0.6 mm line, so header rows are
             ' not split while columns are.
             With ooTableBorderEntete_Massif
-                .TopLine = ooBorderInner
+                .TopLine = ooBorderThick
                 .IsTopLineValid = True
-                .BottomLine = ooBorderInner
+                .BottomLine = ooBorderThick
                 .IsBottomLineValid = True
-                .LeftLine = ooBorderInner
+                .LeftLine = ooBorderThick
                 .IsLeftLineValid = True
-                .RightLine = ooBorderInner
+                .RightLine = ooBorderThick
                 .IsRightLineValid = True
-                .VerticalLine = ooBorderInner
+                .VerticalLine = ooBorderThick
                 .IsVerticalLineValid = True
             End With
 
@@ -542,7 +542,7 @@ Public Class claTableurExportOoCalc
 
                         ' Dans le cas d'une indentation (niveau de ligne > 1), on maquette la ligne
                         If Ligne_Donnees.Level > 1 Then
-                            Cellule_Libelle.LeftBorder = ooBorderTop
+                            Cellule_Libelle.LeftBorder = ooBorderThin
                         End If
 
 
