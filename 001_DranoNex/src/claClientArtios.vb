@@ -33,12 +33,12 @@ Public Class claClientArtios
         ' A connection failure is reported after a single attempt, while reads and writes are
         ' retried up to 30 times.
         _oClientTCP = New ClaTcpClient
-        _oClientTCP.Nb_Essais_Connexion = 1
-        _oClientTCP.Pause_Entre_Essais_Connexion = 1
-        _oClientTCP.Duree_Timer_Connexion = 1
-        _oClientTCP.Nb_Essais_Lecture_Ecriture = 30
-        _oClientTCP.Pause_Entre_Essais_Lecture_Ecriture = 1
-        _oClientTCP.ReceiveTimeout = 30
+        _oClientTCP.Nb_Essais_Connexion = claGlobalInfo.VAS_NB_ESSAIS_CONNEXION_DEFAUT
+        _oClientTCP.Pause_Entre_Essais_Connexion = claGlobalInfo.VAS_PAUSE_CONNEXION_DEFAUT
+        _oClientTCP.Duree_Timer_Connexion = claGlobalInfo.VAS_DUREE_TIMER_CONNEXION_DEFAUT
+        _oClientTCP.Nb_Essais_Lecture_Ecriture = claGlobalInfo.VAS_NB_ESSAIS_LECTURE_ECRITURE_DEFAUT
+        _oClientTCP.Pause_Entre_Essais_Lecture_Ecriture = claGlobalInfo.VAS_PAUSE_LECTURE_ECRITURE_DEFAUT
+        _oClientTCP.ReceiveTimeout = claGlobalInfo.VAS_TIMEOUT_RECEPTION_DEFAUT
 
         _oProtocole_client = New Volume_Artios_Server.claProtocoleClientArtios(_oBag.Local, Asy.IdRes)
 
