@@ -509,8 +509,8 @@ Public Class claClientArtios
                     'Ne concerne que les environnements bilingues pour lesquels les données doivent être utf-8
                     'Ne pas informer VAS de l'existence d'un mode utf-8 même si demande utf-8 cote VMC sans connaitre le jeu de caractères 
                     'de base des design voir section 1.2 du mode d'emploi
-                    Dim s0303004UTF8 As String = "030300004UTF8"
-                    If Not VAS_Envoi_Demande_Client(s0303004UTF8, p_Dialogue.Message_Console, p_Dialogue.Reponse_Serveur) Then
+                    sDemandeClient = "030300004UTF8"
+                    If Not VAS_Envoi_Demande_Client(sDemandeClient, p_Dialogue.Message_Console, p_Dialogue.Reponse_Serveur) Then
                         _oServeurVMC.Console_Ecrire_Erreur_Artios(p_Dialogue.Message_Console)
                         sMessageErreur = _oLocal.GetText(Asy.IdRes, "_#0299", _
                                         "La demande de generation d'etude transmise à Volume Artios Server a echoue")
