@@ -247,13 +247,13 @@ Public Class frmArtiosConfiguration
     ' With the box off, the default port 16000 is shown, and DetailConfig_Modifier_Row stores
     ' 16000 whatever the field holds.
     If Not chk_Num_Port_Serveur.Checked Then
-      txt_Num_Port_Serveur.Text = "16000"
+      txt_Num_Port_Serveur.Text = claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
     End If
 
     ' A width of "0" stands for no VoluEdit images. Ticking the box turns 0 into the default 800,
     ' and unticking writes 0 back.
     If chk_VoluEdit.Checked Then
-      If txt_VoluEdit_Width.BoxText = "0" Then txt_VoluEdit_Width.BoxText = "800"
+      If txt_VoluEdit_Width.BoxText = "0" Then txt_VoluEdit_Width.BoxText = claGlobalInfo.LARGEUR_IMAGE_VOLUEDIT_DEFAUT
     Else
       txt_VoluEdit_Width.BoxText = "0"
     End If
@@ -307,7 +307,7 @@ Public Class frmArtiosConfiguration
     txt_Id_societe.BoxText = ""
     txt_Id_site.BoxText = ""
     txt_Artios_Hostname.BoxText = ""
-    txt_Num_Port_Serveur.BoxText = "16000"
+    txt_Num_Port_Serveur.BoxText = claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
     txt_RepertoireSTD.BoxText = ""
     txt_RepertoireMFG.BoxText = ""
     txt_RepertoireARD.BoxText = ""
@@ -385,7 +385,7 @@ Public Class frmArtiosConfiguration
       txt_VoluEdit_Width.BoxText = .VOLUEDIT_WIDTH
       ' The port box is ticked only when the stored port differs from the default 16000. A
       ' configuration on the default port therefore reopens with the port field read-only.
-      chk_Num_Port_Serveur.Checked = .ARTIOS_PORT <> "16000"
+      chk_Num_Port_Serveur.Checked = .ARTIOS_PORT <> claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
       chk_MFG.Checked = .MFG_SEARCH
       chk_ARD.Checked = .ARD_SEARCH
 
@@ -697,7 +697,7 @@ Public Class frmArtiosConfiguration
       If chk_Num_Port_Serveur.Checked Then
         .ARTIOS_PORT = txt_Num_Port_Serveur.BoxText
       Else
-        .ARTIOS_PORT = "16000"
+        .ARTIOS_PORT = claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
       End If
       ' The counts come from the filtered views at save time.
       .OVERLAYS = _dv_ListeOverlays.Count
