@@ -625,7 +625,7 @@ Public Class frmArtiosConfiguration
     Try
       _DataConfigArtios.Save_Fichier(_RowModif, _dv_ListeOverlays, _dv_ListeChamps)
     Catch Ex As Exception
-      MsgBox(_oLocal.GetText(Asy.IdRes, "_#0438", "L'écriture du fichier de configuration a échoué") & " : " & vbCrLf & Ex.Message, 16, Me.Text)
+      MsgBox(_oLocal.GetText(Asy.IdRes, "_#0438", "L'écriture du fichier de configuration a échoué") & " : " & vbCrLf & Ex.Message, MsgBoxStyle.Critical, Me.Text)
       Return False
     End Try
 
