@@ -256,7 +256,6 @@ Public Class frmArtiosProprietes
     End Sub
 
     Private Sub gri_Proprietes_CellMouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles gri_Proprietes.CellMouseMove
-        Dim l_Style As New DataGridViewCellStyle
         ' Reset on every move, so leaving a link cell restores the normal cursor and disables the
         ' click.
         gri_Proprietes.Cursor = Cursors.Default
