@@ -113,7 +113,7 @@ Public Class claUserGlobalSettings
             ' Out-of-range values are replaced rather than rejected: 80 becomes 15000, while 1025
             ' and 65535 are kept.
             If Value < 1025 OrElse Value > 65535 Then
-                _Vmc_Listening_Port = CInt("15000") ' Valeur par d_faut
+                _Vmc_Listening_Port = CInt(claGlobalInfo.LISTENING_PORT_VMC_DEFAUT) ' Valeur par d_faut
             Else
                 _Vmc_Listening_Port = Value
             End If
@@ -755,7 +755,7 @@ Public Class claUserGlobalSettings
 
             ' R_cup_ration des param_tres
             ' ---------------------------
-            _Vmc_Listening_Port = CType(.GetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, "15000"), Integer)
+            _Vmc_Listening_Port = CType(.GetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, claGlobalInfo.LISTENING_PORT_VMC_DEFAUT), Integer)
             _Vmc_Update_Directory = .GetValue(SECTION_VMC, KEY_VMC_UPDATE_DIRECTORY, "")
             _Vmc_Nom_Societe = .GetValue(SECTION_VMC, KEY_VMC_NOM_SOCIETE, "")
             _Vmc_SMTP_Server = .GetValue(SECTION_VMC, KEY_VMC_SMTP_SERVER, "smtp.mailhost.example")
@@ -789,7 +789,7 @@ Public Class claUserGlobalSettings
             ' CByte accepts only 0–255, so "300" throws OverflowException and "abc" throws
             ' InvalidCastException. The cast to eLogiciel does not check that the number is a
             ' defined member.
-            _Tableur_Logiciel = CType(CByte(.GetValue(SECTION_TABLEUR, KEY_TABLEUR_LOGICIEL, CStr(CByte(0)))), eLogiciel)
+            _Tableur_Logiciel = CType(CByte(.GetValue(SECTION_TABLEUR, KEY_TABLEUR_LOGICIEL, CStr(CByte(eLogiciel.Excel)))), eLogiciel)
             _Tableur_Output_Directory = .GetValue(SECTION_TABLEUR, KEY_TABLEUR_OUTPUT_DIRECTORY, String.Empty)
 
             ' The date-default key acts as the marker for the whole section. If it is missing, all
@@ -1036,7 +1036,7 @@ Public Class claUserGlobalSettings
 
             ' G_n_ration des param_tres
             ' -------------------------
-            If _Vmc_Listening_Port = CDbl("15000") Then
+            If _Vmc_Listening_Port = CDbl(claGlobalInfo.LISTENING_PORT_VMC_DEFAUT) Then
                 ' The default port 15000 is written as Nothing instead of "15000". Load_Settings
                 ' supplies "15000" when it reads this key, and the Vmc_Listening_port setter falls
                 ' back to 15000, so these three literals must stay equal.
