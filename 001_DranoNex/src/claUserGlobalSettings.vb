@@ -722,7 +722,7 @@ Public Class claUserGlobalSettings
 
             ' R_cup_ration des param_tres
             ' ---------------------------
-            _Mode_Trace = CType(.GetValue(SECTION_VMC, KEY_VMC_MODE_TRACE, CBool(False).ToString), Boolean)
+            _Mode_Trace = CType(.GetValue(SECTION_VMC, KEY_VMC_MODE_TRACE, False.ToString), Boolean)
             ' CType accepts "True"/"False" in any case, or a numeric string. Any other text throws
             ' InvalidCastException.
             _Vmc_User_Settings = CType(.GetValue(SECTION_VMC, KEY_VMC_USER_SETTINGS, Boolean.FalseString), Boolean)
@@ -771,18 +771,18 @@ Public Class claUserGlobalSettings
             _Artios_Width = CType(.GetValue(SECTION_PREF_ARTIOS, KEY_PREF_ARTIOS_WIDTH, "0"), Integer)
             _Artios_Height = CType(.GetValue(SECTION_PREF_ARTIOS, KEY_PREF_ARTIOS_HEIGHT, "0"), Integer)
 
-            _Artios_Enable = CType(.GetValue(SECTION_ARTIOS, KEY_ARTIOS_ENABLE, CBool(False).ToString), Boolean)
+            _Artios_Enable = CType(.GetValue(SECTION_ARTIOS, KEY_ARTIOS_ENABLE, False.ToString), Boolean)
             _Artios_Config_Directory = .GetValue(SECTION_ARTIOS, KEY_ARTIOS_CONFIG_DIRECTORY, "")
 
-            _VoluEdit_Update = CType(.GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_UPDATE, CBool(False).ToString), Boolean)
-            _VoluEdit_Documents_Update = CType(.GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_DOCUMENTS_UPDATE, CBool(False).ToString), Boolean)
+            _VoluEdit_Update = CType(.GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_UPDATE, False.ToString), Boolean)
+            _VoluEdit_Documents_Update = CType(.GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_DOCUMENTS_UPDATE, False.ToString), Boolean)
 
             _VoluEdit_Update_Directory = .GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_UPDATE_DIRECTORY, "")
             _VoluEdit_DVE_Update_Directory = .GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_DVE_UPDATE_DIRECTORY, "")
             _VoluEdit_CVE_Update_Directory = .GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_CVE_UPDATE_DIRECTORY, "")
             _VoluEdit_EVE_Update_Directory = .GetValue(SECTION_VOLUEDIT, KEY_VOLUEDIT_EVE_UPDATE_DIRECTORY, "")
 
-            _Genero_Update = CType(.GetValue(SECTION_GENERO, KEY_GENERO_UPDATE, CBool(False).ToString), Boolean)
+            _Genero_Update = CType(.GetValue(SECTION_GENERO, KEY_GENERO_UPDATE, False.ToString), Boolean)
             _Genero_Source_Directory = .GetValue(SECTION_GENERO, KEY_GENERO_SOURCE_DIRECTORY, "")
             _Genero_Destination_Directory = .GetValue(SECTION_GENERO, KEY_GENERO_DESTINATION_DIRECTORY, "")
 
@@ -828,7 +828,7 @@ Public Class claUserGlobalSettings
             ' Outside multi-session the relay setting is forced to False, whatever is stored.
             ' Save_Settings still writes the in-memory value back.
             If SystemTools.MultiSession() Then
-                _Tableur_Relais = CType(.GetValue(SECTION_TABLEUR, KEY_TABLEUR_RELAIS, CBool(False).ToString), Boolean)
+                _Tableur_Relais = CType(.GetValue(SECTION_TABLEUR, KEY_TABLEUR_RELAIS, False.ToString), Boolean)
             Else
                 _Tableur_Relais = False
             End If
