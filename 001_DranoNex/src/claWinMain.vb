@@ -267,7 +267,7 @@ Public Class claWinMain
         Dim l_Tableau_Fichiers() As String
         Dim l_DateModifCible As Date
         Dim l_Txt_Erreur As String = ""
-        Dim l_ChampTraite As String = ""
+        Dim l_CheminCible As String = ""
 
         If Not _Argument_Background Then
             ' The progress bar is reset before the early returns, so it is also cleared when
@@ -307,23 +307,23 @@ Public Class claWinMain
             ' sans séparateur final), est retiré
             l_RepertoireCible = p_Repertoire_Destination & Path.GetDirectoryName(l_FichierSource).Substring(p_Repertoire_Source.TrimEnd("\"c, "/"c).Length)
             l_FichierCible = Path.GetFileName(l_FichierSource)
-            l_ChampTraite = Path.Combine(l_RepertoireCible, l_FichierCible)
+            l_CheminCible = Path.Combine(l_RepertoireCible, l_FichierCible)
 
             ' Si le fichier existe déjà, déterminer si la date du fichier source est plus récente que la date du fichier cible
-            If My.Computer.FileSystem.FileExists(l_ChampTraite) Then
+            If My.Computer.FileSystem.FileExists(l_CheminCible) Then
                 ' Only a strictly newer source date triggers a copy; an equal or older date leaves
                 ' the target untouched.
-                If FileDateTime(l_FichierSource) > FileDateTime(l_ChampTraite) Then
+                If FileDateTime(l_FichierSource) > FileDateTime(l_CheminCible) Then
                     l_ModifierFichierCible = True
                     ' supprimer le fichier cible
                     Try
-                        Kill(l_ChampTraite)
+                        Kill(l_CheminCible)
                     Catch ex As Exception
                         ' If the old target cannot be deleted, the copy is skipped, logged, and the
                         ' old file remains.
                         l_ModifierFichierCible = False
                         _oServeurVMC.Console_Ecrire_Erreur(_oLocal.GetText(Asy.IdRes, "_#0337", "Impossible de copier le fichier : %1", l_FichierCible))
-                        l_Txt_Erreur = "Fichier cible  = " & l_ChampTraite & vbCrLf & "Erreur = " & ex.Message
+                        l_Txt_Erreur = "Fichier cible  = " & l_CheminCible & vbCrLf & "Erreur = " & ex.Message
                         _oServeurVMC.Console_Ecrire_Pile_Erreur_Trace(l_Txt_Erreur)
                     End Try
                 End If
@@ -346,10 +346,10 @@ Public Class claWinMain
 
             If l_ModifierFichierCible Then
                 Try
-                    FileCopy(l_FichierSource, l_ChampTraite)
+                    FileCopy(l_FichierSource, l_CheminCible)
                 Catch ex As Exception
                     _oServeurVMC.Console_Ecrire_Erreur(_oLocal.GetText(Asy.IdRes, "_#0337", "Impossible de copier le fichier : %1", l_FichierCible))
-                    l_Txt_Erreur = "Fichier source = " & l_FichierSource & vbCrLf & "Fichier cible  = " & l_ChampTraite & vbCrLf & "Erreur = " & ex.Message
+                    l_Txt_Erreur = "Fichier source = " & l_FichierSource & vbCrLf & "Fichier cible  = " & l_CheminCible & vbCrLf & "Erreur = " & ex.Message
                     _oServeurVMC.Console_Ecrire_Pile_Erreur_Trace(l_Txt_Erreur)
                 End Try
             End If
