@@ -200,7 +200,7 @@ Public Class claObservateur
         Dim Res As Boolean = True
         Dim On_Boucle As Boolean = True
         Dim s As New FileInfo(p_FilePath)
-        Dim LimitMessage As DateTime = Now
+        Dim DebutAttente As DateTime = Now
         Dim LastValidFileLength As Long = 0
         Dim LastCheckedFileLength As Long = 0
         Dim NbReached As Integer = 0
@@ -213,7 +213,7 @@ Public Class claObservateur
             Threading.Thread.Sleep(ctTempoCycle)
             ' The five-minute limit counts from when the wait began, not from the last size
             ' change, so a copy still growing after 300 seconds is never printed.
-            If DateDiff(DateInterval.Second, LimitMessage, Now) >= ctTempoTimeOut * 60 Then
+            If DateDiff(DateInterval.Second, DebutAttente, Now) >= ctTempoTimeOut * 60 Then
                 Res = False
                 On_Boucle = False
             Else
