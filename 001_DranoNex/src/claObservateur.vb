@@ -130,7 +130,7 @@ Public Class claObservateur
             Else
                 ' The configuration number and printer settings travel with the watcher, so the
                 ' Created handler can tell which printer to use from the sender alone.
-                Watcher = New claWatcher((L_Row.num_config))
+                Watcher = New claWatcher(L_Row.num_config)
                 Printer = _Printers.FindPrinter(L_Row.printer_name)
                 If Printer Is Nothing Then
                     RaiseEvent SendMessage(Me, New VMCMessageEventArgs(ctPrefixMsg & "Erreur Config #" & L_Row.num_config.ToString & " : Imprimante inconnue : " & L_Row.printer_name, "?", False))
