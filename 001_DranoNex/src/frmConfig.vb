@@ -412,8 +412,8 @@ Partial Public Class frmConfig
 
         ' A new language is kept by the localisation. The screens already built keep their texts
         ' until the next start.
-        If CStr(cbo_Language.SelectedKey) <> _Ancien_Language Then
-            _oLocal.Language = CStr(cbo_Language.SelectedKey)
+        If cbo_Language.SelectedKey <> _Ancien_Language Then
+            _oLocal.Language = cbo_Language.SelectedKey
             MsgBox(_oLocal.GetText(Asy.IdRes, "_#0286", "La nouvelle langue sera prise en compte au prochain démarrage de DranoNex."), MsgBoxStyle.Information, Me.Text)
         End If
 
