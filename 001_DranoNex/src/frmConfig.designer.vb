@@ -327,7 +327,7 @@ Partial Class frmConfig
         'txt_Num_Port_Serveur
         '
         Me.txt_Num_Port_Serveur.Autoscaling = True
-        Me.txt_Num_Port_Serveur.BoxDataType = CType(1, CalreVo.Controls.eTextBoxDataType)
+        Me.txt_Num_Port_Serveur.BoxDataType = CalreVo.Controls.eTextBoxDataType.Int
         Me.txt_Num_Port_Serveur.BoxText = "00000"
         Me.txt_Num_Port_Serveur.BoxWidth = 60
         Me.txt_Num_Port_Serveur.LabelFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -362,7 +362,7 @@ Partial Class frmConfig
         'txt_SMTP_NumPort
         '
         Me.txt_SMTP_NumPort.Autoscaling = True
-        Me.txt_SMTP_NumPort.BoxDataType = CType(1, CalreVo.Controls.eTextBoxDataType)
+        Me.txt_SMTP_NumPort.BoxDataType = CalreVo.Controls.eTextBoxDataType.Int
         Me.txt_SMTP_NumPort.BoxWidth = 60
         Me.txt_SMTP_NumPort.LabelFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.txt_SMTP_NumPort.LabelText = "xxx"
