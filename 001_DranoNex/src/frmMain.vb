@@ -674,7 +674,7 @@ Public Class frmMain
         Return w_Trouve
     End Function
 
-    Private Sub TestExcelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_TestProtocole.Click
+    Private Sub mnu_TestProtocole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_TestProtocole.Click
         Dim w_Frm As New frmTestProtocole()
         w_Frm._oBag = _oBag
         w_Frm._oServeurVMC = _oServeurVMC

@@ -368,7 +368,7 @@ Public Class frmTestProtocole
     ''' <summary>
     ''' The form opens on an empty document with no file path.
     ''' </summary>
-    Private Sub frmTestExcel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTestProtocole_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Fichier_Nouveau()
     End Sub
     Private Sub ts_btn_Ouvrir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ts_btn_Ouvrir.Click
