@@ -44,7 +44,7 @@ Public Class claProtocoleClientArtios
         p_Message = ""
         If p_Demande_Formatee.Length < 7 OrElse Not p_Demande_Formatee.StartsWith("0303") _
            OrElse Not IsNumeric(p_Demande_Formatee.Substring(4, 3)) _
-           OrElse p_Demande_Formatee.IndexOfAny({ChrW(13), ChrW(10)}) >= 0 Then
+           OrElse p_Demande_Formatee.IndexOfAny({ControlChars.Cr, ControlChars.Lf}) >= 0 Then
             p_Message = _oLocal.GetText(_IdRes, "_#VAS01", "Demande à Volume Artios Server incorrecte : %1", p_Demande_Formatee)
             Return True
         End If
