@@ -145,7 +145,7 @@ Public Class Range
             Dim w_Largeur As Double = 0
             For Each w_Cellule As Cellule In _Feuille._Cellules.Values
                 If w_Cellule.Colonne <> w_Colonne OrElse w_Cellule.Ligne < _Lig1 OrElse w_Cellule.Ligne > _Lig2 Then Continue For
-                For Each w_Ligne As String In w_Cellule.f_Texte().Split(ChrW(10))
+                For Each w_Ligne As String In w_Cellule.f_Texte().Split(ControlChars.Lf)
                     w_Largeur = Math.Max(w_Largeur, w_Ligne.Length * CDbl(w_Cellule.Police_Taille) / 11 + 0.71)
                 Next
             Next

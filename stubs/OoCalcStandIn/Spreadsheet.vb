@@ -187,7 +187,7 @@ Public Class TableColumn
             Dim w_Largeur As Double = 0
             For Each w_Cellule As CelluleCalc In _Feuille._Cellules.Values
                 If w_Cellule.Colonne <> _Index Then Continue For
-                For Each w_Ligne As String In w_Cellule.f_Texte().Split(ChrW(10))
+                For Each w_Ligne As String In w_Cellule.f_Texte().Split(ControlChars.Lf)
                     w_Largeur = Math.Max(w_Largeur, w_Ligne.Length * w_Cellule.CharHeight * 19)
                 Next
             Next
