@@ -38,12 +38,12 @@ Public Class claClientRelais
         _oLocal = _oBag.Local
         _oServeurVMC = p_Serveur
         _oClientTCP = New ClaTcpClient()
-        _oClientTCP.Nb_Essais_Connexion = 1
-        _oClientTCP.Pause_Entre_Essais_Connexion = 1
-        _oClientTCP.Duree_Timer_Connexion = 5
-        _oClientTCP.Nb_Essais_Lecture_Ecriture = 5
-        _oClientTCP.Pause_Entre_Essais_Lecture_Ecriture = 1
-        _oClientTCP.ReceiveTimeout = 15
+        _oClientTCP.Nb_Essais_Connexion = claGlobalInfo.RELAIS_NB_ESSAIS_CONNEXION_DEFAUT
+        _oClientTCP.Pause_Entre_Essais_Connexion = claGlobalInfo.RELAIS_PAUSE_CONNEXION_DEFAUT
+        _oClientTCP.Duree_Timer_Connexion = claGlobalInfo.RELAIS_DUREE_TIMER_CONNEXION_DEFAUT
+        _oClientTCP.Nb_Essais_Lecture_Ecriture = claGlobalInfo.RELAIS_NB_ESSAIS_LECTURE_ECRITURE_DEFAUT
+        _oClientTCP.Pause_Entre_Essais_Lecture_Ecriture = claGlobalInfo.RELAIS_PAUSE_LECTURE_ECRITURE_DEFAUT
+        _oClientTCP.ReceiveTimeout = claGlobalInfo.RELAIS_TIMEOUT_RECEPTION_DEFAUT
 
     End Sub
 
