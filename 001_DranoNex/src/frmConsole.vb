@@ -160,8 +160,6 @@ Public Class frmConsole
                 ' ">$" marks the server start notice, so the localized start text is appended.
                 If sData.IndexOf(">$") > -1 Then
                     sData = sData.Replace(">$", ">") & _oLocal.GetText(Asy.IdRes, "_#0296", "Serveur démarré")
-                Else
-                    sData = sData
                 End If
 
             End If
