@@ -29,9 +29,9 @@ Public Class claUserGlobalSettings
     Private _oXmlManager_User As claXmlIniManager
     Private _oXmlManager_All As claXmlIniManager
 
-    Private _Flag_Fichier_Commun_Existe As Boolean          ' Si oui => les param_tres utilisateurs ont _t_ sauvegard_s dans le fichier commun
+    Private _Flag_Fichier_Commun_Existe As Boolean          ' Si oui => les paramètres utilisateurs ont été sauvegardés dans le fichier commun
 
-    Private _Flag_Fichier_User_Enregistre As Boolean        ' Si oui => les param_tres des autres utilisateurs ont _t_ remis _ blanc dans le fichier commun
+    Private _Flag_Fichier_User_Enregistre As Boolean        ' Si oui => les paramètres des autres utilisateurs ont été remis à blanc dans le fichier commun
 
     ' Chemin et noms des fichiers XML
     Private _Chemin_Fichier As String = ""
@@ -41,7 +41,7 @@ Public Class claUserGlobalSettings
 
 #End Region '	Membres
 
-#Region " Propri_t_s "
+#Region " Propriétés "
 
     ''' <summary>
     ''' This is cleared by Load, Save and Reload_All_Users_Settings, and set only when a file Save
@@ -113,7 +113,7 @@ Public Class claUserGlobalSettings
             ' Out-of-range values are replaced rather than rejected: 80 becomes 15000, while 1025
             ' and 65535 are kept.
             If Value < 1025 OrElse Value > 65535 Then
-                _Vmc_Listening_Port = CInt(claGlobalInfo.LISTENING_PORT_VMC_DEFAUT) ' Valeur par d_faut
+                _Vmc_Listening_Port = CInt(claGlobalInfo.LISTENING_PORT_VMC_DEFAUT) ' Valeur par défaut
             Else
                 _Vmc_Listening_Port = Value
             End If
@@ -502,7 +502,7 @@ Public Class claUserGlobalSettings
     End Property
     Private _dsConfigObservateur As dsConfigObservateur0
 
-#End Region '	Propri_t_s
+#End Region '	Propriétés
 
 #Region " Constantes publiques "
 
@@ -531,7 +531,7 @@ Public Class claUserGlobalSettings
     Private Const SECTION_OBSERVATEUR_CONFIGURATIONS As String = "observateur.configurations"
     Private Const SECTION_UPDATE As String = "update"
 
-    ' Cl_s du fichier ini
+    ' Clés du fichier ini
     ' -------------------
     Private Const KEY_AUTO_UPDATE As String = "autoupdate"
     Private Const KEY_LAST_VERSION As String = "last_version"
@@ -631,7 +631,7 @@ Public Class claUserGlobalSettings
         ' Ajustement de la langue en cours
         _oLocal = p_Local
 
-        ' Chargement des param_tres utilisateur
+        ' Chargement des paramètres utilisateur
         ' -------------------------------------
         Load()
 
@@ -639,7 +639,7 @@ Public Class claUserGlobalSettings
 
 #End Region '	Constructeur - Destructeur
 
-#Region " M_thodes publiques "
+#Region " Méthodes publiques "
 
     ''' <summary>
     ''' This can be called again at any time. It recreates both managers from disk, so property
@@ -652,14 +652,14 @@ Public Class claUserGlobalSettings
         _Message_Erreur = ""
         _Chemin_Fichier = ""
 
-        ' Fichier commun de param_trage existe ?
+        ' Fichier commun de paramétrage existe ?
         '---------------------------------------
         Dim p_Fichier As String = My.Computer.FileSystem.CombinePath(claXmlIniManager.Get_CommonAppData_Path(), "DranoNex.global.settings.xml")
         ' This is tested before the manager loads the path, so the flag tells whether the shared
         ' file was on disk at the time of this Load.
         _Flag_Fichier_Commun_Existe = My.Computer.FileSystem.FileExists(p_Fichier)
 
-        ' Chargement des 2 fichiers de param_trages
+        ' Chargement des 2 fichiers de paramétrages
         ' ------------------------------------------
         _oXmlManager_All = New claXmlIniManager()
         _oXmlManager_All.Load_ThisPath(p_Fichier)
@@ -671,12 +671,12 @@ Public Class claUserGlobalSettings
         ' file, and that flag decides which file supplies the shared values.
         Load_User_Settings()
 
-        ' V_rification s'il faut utiliser fichier commun ou fichier sp_cifique 
+        ' Vérification s'il faut utiliser fichier commun ou fichier spécifique 
         ' --------------------------------------------------------------------
         If _Vmc_User_Settings Then
 
-            ' - Un _dition sp_cifique est activ_e => charger les param_tres
-            '   propres _ l'utilisateur (et qui ont _cras_ ceux par d_faut)
+            ' - Un édition spécifique est activée => charger les paramètres
+            '   propres à l'utilisateur (et qui ont écrasé ceux par défaut)
             ' -------------------------------------------------------------
             Load_Settings(_oXmlManager_User)
             ' In user mode the shared file is never read. A key missing from the user file takes
@@ -685,11 +685,11 @@ Public Class claUserGlobalSettings
 
         Else
 
-            ' - Utiliser les param_tres par d_faut
+            ' - Utiliser les paramètres par défaut
             '   => Cela peux venir du fait que :
-            '      a) aucun param_trage n'a _t_ _dit_
-            '      b) le param_trage utilisateur a _t_ removed
-            '      c) le param_trage utilisateur a _t_ remis _ la valeur par d_faut
+            '      a) aucun paramétrage n'a été édité
+            '      b) le paramétrage utilisateur a été removed
+            '      c) le paramétrage utilisateur a été remis à la valeur par défaut
             ' -----------------------------------------------------------------
 
             ' - Si pas de fichier commun, chargement de l_'IHM utilisateur
@@ -707,7 +707,7 @@ Public Class claUserGlobalSettings
 
             ' - Si le fichier commun existe, il est lu pour obtenir :
             '   - l_'IHM utilisateur
-            '   - Tous les param_tres par d_faut
+            '   - Tous les paramètres par défaut
             ' ------------------------------------------------------
             Load_Settings(_oXmlManager_All)
 
@@ -720,7 +720,7 @@ Public Class claUserGlobalSettings
 
         With _oXmlManager_User
 
-            ' R_cup_ration des param_tres
+            ' Récupération des paramètres
             ' ---------------------------
             _Mode_Trace = CType(.GetValue(SECTION_VMC, KEY_VMC_MODE_TRACE, False.ToString), Boolean)
             ' CType accepts "True"/"False" in any case, or a numeric string. Any other text throws
@@ -753,7 +753,7 @@ Public Class claUserGlobalSettings
 
         With p_XmlManager
 
-            ' R_cup_ration des param_tres
+            ' Récupération des paramètres
             ' ---------------------------
             _Vmc_Listening_Port = CType(.GetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, claGlobalInfo.LISTENING_PORT_VMC_DEFAUT), Integer)
             _Vmc_Update_Directory = .GetValue(SECTION_VMC, KEY_VMC_UPDATE_DIRECTORY, "")
@@ -852,8 +852,8 @@ Public Class claUserGlobalSettings
 
         If _Vmc_User_Settings Then
 
-            ' - Un _dition sp_cifique est activ_e
-            '   => enregistrer les param_tres utilisateur
+            ' - Un édition spécifique est activée
+            '   => enregistrer les paramètres utilisateur
             ' ---------------------------------------------------
             If Not Save_User_Settings() Then
                 Return False
@@ -867,13 +867,13 @@ Public Class claUserGlobalSettings
 
         Else
 
-            ' - Un _dition sp_cifique est d_sactiv_e 
+            ' - Un édition spécifique est désactivée 
             '   Plusieurs cas :
-            '   a) il se peut qu'il n'y ait jamais eu d'_dition sp_cifique
-            '      => enregistrer les params par d_faut (donc m_l_ ceux de l'utilisateur courant)
-            '   b) il se peut que l'utilisateur en cours ai d_sactiv_ son _dition sp_cifique
-            '      => enregistrer les params par d_faut
-            '      => la section [VMC] pour les param_tres utilisateur est supprim_e
+            '   a) il se peut qu'il n'y ait jamais eu d'édition spécifique
+            '      => enregistrer les params par défaut (donc mêlé ceux de l'utilisateur courant)
+            '   b) il se peut que l'utilisateur en cours ai désactivé son édition spécifique
+            '      => enregistrer les params par défaut
+            '      => la section [VMC] pour les paramètres utilisateur est supprimée
             ' -------------------------------------------------------------------------------------
             RAZ_User_Settings()
 
@@ -914,7 +914,7 @@ Public Class claUserGlobalSettings
         ' file.
         _Vmc_User_Settings = False
 
-        '   => RAZ les param_tres utilisateur
+        '   => RAZ les paramètres utilisateur
         ' ---------------------------------------------------
         RAZ_User_Settings()
 
@@ -926,9 +926,9 @@ Public Class claUserGlobalSettings
 
     End Function
 
-#End Region '   M_thodes publiques
+#End Region '   Méthodes publiques
 
-#Region " M_thodes priv_es "
+#Region " Méthodes privées "
 
     Private Function Save_User_Settings() As Boolean
 
@@ -936,7 +936,7 @@ Public Class claUserGlobalSettings
         ' ----------------------------------
         With _oXmlManager_User
 
-            ' G_n_ration des param_tres utilisateur
+            ' Génération des paramètres utilisateur
             ' -------------------------------------
             .SetValue(SECTION_VMC, KEY_VMC_MODE_TRACE, CStr(_Mode_Trace))
             ' CStr of a Boolean gives "True" or "False", which the CType in Load_User_Settings
@@ -945,7 +945,7 @@ Public Class claUserGlobalSettings
             .SetValue(SECTION_VMC, KEY_VMC_USER_NAME, _Vmc_User_Name)
             .SetValue(SECTION_VMC, KEY_VMC_USER_EMAIL, _Vmc_User_eMail)
 
-            ' M_morisation du chemin, car .SetValue provoque .Save auto
+            ' Mémorisation du chemin, car .SetValue provoque .Save auto
             '------------------------------------------------------------
             _Chemin_Fichier = .FilePath
 
@@ -983,7 +983,7 @@ Public Class claUserGlobalSettings
         ' ----------------------------------
         With _oXmlManager_User
 
-            ' G_n_ration des param_tres utilisateur
+            ' Génération des paramètres utilisateur
             ' -------------------------------------
             _Mode_Trace = p_Mode_Trace
             .SetValue(SECTION_VMC, KEY_VMC_MODE_TRACE, CStr(_Mode_Trace))
@@ -1034,13 +1034,13 @@ Public Class claUserGlobalSettings
         ' ----------------------------------
         With p_XmlManager
 
-            ' G_n_ration des param_tres
+            ' Génération des paramètres
             ' -------------------------
             If _Vmc_Listening_Port = CDbl(claGlobalInfo.LISTENING_PORT_VMC_DEFAUT) Then
                 ' The default port 15000 is written as Nothing instead of "15000". Load_Settings
-                ' supplies "15000" when it reads this key, and the Vmc_Listening_port setter falls
-                ' back to 15000, so these three literals must stay equal.
-                .SetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, CType(Nothing, String)) ' Valeur par d_faut
+                ' supplies LISTENING_PORT_VMC_DEFAUT when it reads this key, and the
+                ' Vmc_Listening_port setter falls back to the same constant.
+                .SetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, CType(Nothing, String)) ' Valeur par défaut
             Else
                 .SetValue(SECTION_VMC, KEY_VMC_LISTENING_PORT, CStr(_Vmc_Listening_Port))
             End If
@@ -1092,7 +1092,7 @@ Public Class claUserGlobalSettings
             .SetValue(SECTION_OPENOFFICE, KEY_OPENOFFICE_FORMAT_ANNEE, _OpenOffice_Format_Annee)
             .SetValue(SECTION_OPENOFFICE, KEY_OPENOFFICE_FORMAT_DATEDEFAUT, _OpenOffice_Format_DateDefaut)
 
-            ' M_morisation du chemin, car .SetValue provoque .Save auto
+            ' Mémorisation du chemin, car .SetValue provoque .Save auto
             '------------------------------------------------------------
             _Chemin_Fichier = .FilePath
 
@@ -1196,6 +1196,6 @@ Public Class claUserGlobalSettings
 
     End Sub
 
-#End Region '	M_thodes priv_es
+#End Region '	Méthodes privées
 
 End Class
