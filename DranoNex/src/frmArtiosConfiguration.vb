@@ -373,6 +373,11 @@ Public Class frmArtiosConfiguration
       txt_Id_site.BoxText = .VOLUME_ID_SITE
       txt_Artios_Hostname.BoxText = .ARTIOS_HOSTNAME
       txt_Num_Port_Serveur.BoxText = .ARTIOS_PORT
+      ' The port box is ticked only when the stored port differs from the default 16000. A
+      ' configuration on the default port therefore reopens with the port field read-only.
+      ' Ticked before chk_VoluEdit, whose change lays the form out and would otherwise put the
+      ' default port into the unticked field.
+      chk_Num_Port_Serveur.Checked = .ARTIOS_PORT <> claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
       txt_RepertoireSTD.BoxText = .STD_ROOT_DIRECTORY
       txt_RepertoireMFG.BoxText = .MFG_ROOT_DIRECTORY
       txt_RepertoireARD.BoxText = .ARD_ROOT_DIRECTORY
@@ -383,9 +388,6 @@ Public Class frmArtiosConfiguration
       txt_VoluEdit_Repertoire.BoxText = .VOLUEDIT_DIRECTORY
       chk_VoluEdit.Checked = .VOLUEDIT_IMAGE
       txt_VoluEdit_Width.BoxText = .VOLUEDIT_WIDTH
-      ' The port box is ticked only when the stored port differs from the default 16000. A
-      ' configuration on the default port therefore reopens with the port field read-only.
-      chk_Num_Port_Serveur.Checked = .ARTIOS_PORT <> claGlobalInfo.LISTENING_PORT_ARTIOS_SERVER_DEFAUT
       chk_MFG.Checked = .MFG_SEARCH
       chk_ARD.Checked = .ARD_SEARCH
 

@@ -88,7 +88,8 @@ Public Class ArtiosTests
     ''' </summary>
     <Fact>
     Public Sub Ecrans_Environnement_Et_Champ_Enregistres_Rendent_OK()
-        Dim lRepertoire As String = Preparer_Environnement(Port_Libre())
+        Dim lPort_VAS As Integer = Port_Libre()
+        Dim lRepertoire As String = Preparer_Environnement(lPort_VAS)
         For Each lSous As String In {"std", "xml", "images", "voluedit"}
             Directory.CreateDirectory(Path.Combine(lRepertoire, lSous))
         Next
@@ -128,6 +129,16 @@ Public Class ArtiosTests
             Assert.False(lForm.Visible)
             Assert.Equal(DialogResult.OK, lForm.DialogResult)
         End Using
+        ' Reopened with VoluEdit on, renamed and saved, the environment keeps its own VAS port.
+        Using lForm As New DranoNex.frmArtiosConfiguration(lBag)
+            lForm.Formulaire_Configurer(DranoNex.eModeSaisie.Modification, 1)
+            lForm.Show()
+            ConfigTests.f_Ctl(Of VSTextBox)(lForm, "txt_Nom_Env").BoxText = "Test2"
+            ConfigTests.f_Ctl(Of Button)(lForm, "btn_OK").PerformClick()
+        End Using
+        Dim lRelu As New dsConfigArtios0
+        Call New claDataConfigArtios(lRepertoire).Load(lRelu)
+        Assert.Equal(CStr(lPort_VAS), lRelu.CONFIG_ARTIOS.FindByNUM_CONFIG(1).ARTIOS_PORT)
 
         Using lChamp As New DranoNex.frmArtiosChamp(lBag, 1)
             lChamp.Formulaire_Configurer(DranoNex.eModeSaisie.Creation, -1)
