@@ -230,6 +230,15 @@ Public Class VSTextBox
         MyBase.OnGotFocus(e)
         TextBox1.Focus()
     End Sub
+
+    ''' <summary>
+    ''' Atteinte par tabulation, la zone ne choisit pas TextBox1 elle-même : OnGotFocus le fait. Sous
+    ''' Mono, la choisir quand le formulaire vient de refuser la sortie d'une autre zone ferait de
+    ''' celle-ci le contrôle actif de cette zone, qui la resélectionnerait en vain au focus suivant.
+    ''' </summary>
+    Protected Overrides Sub [Select](ByVal directed As Boolean, ByVal forward As Boolean)
+        MyBase.Select(False, forward)
+    End Sub
 #End Region
 
 #Region "Evenements"

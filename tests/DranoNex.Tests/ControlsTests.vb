@@ -49,6 +49,28 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Une saisie refusée, reprise d'un clic et corrigée, passe par tabulation à la zone suivante.
+    ''' </summary>
+    <Fact>
+    Public Sub TextBox_Refusee_Puis_Corrigee_Passe_A_La_Zone_Suivante()
+        Dim v_Zone As New VSTextBox With {.BoxDataType = eTextBoxDataType.Int}
+        Dim v_Suivante As New VSComboBox With {.Top = 30}
+        Using v_Form As New Form With {.ShowInTaskbar = False}
+            v_Form.Controls.AddRange(New Control() {v_Zone, v_Suivante})
+            v_Form.Show()
+            v_Zone.Focus()
+            v_Zone.Text = "abc"
+            v_Form.SelectNextControl(v_Form.ActiveControl, True, True, True, True)
+            Assert.True(v_Zone.ContainsFocus)
+            v_Zone.Controls.OfType(Of TextBox)().First().Select()
+            v_Zone.Text = "2530"
+            v_Form.SelectNextControl(v_Form.ActiveControl, True, True, True, True)
+            Application.DoEvents()
+            Assert.True(v_Suivante.ContainsFocus)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub DataGrid_Sans_Ligne_Na_Pas_De_Ligne_Courante()
         Dim v_Table As New DataTable
